@@ -1,0 +1,69 @@
+using System;
+using System.Security;
+using System.Windows.Forms;
+
+namespace APPRON71
+{
+    public class MsgBox
+    {
+        public static DialogResult Show(IWin32Window owner, string messageBoxText,
+                    string caption, MessageBoxButtons button, MessageBoxIcon icon)
+        {
+            // A new instance per call gives each box its own hook handle.
+            MsgBox msgboxEx = new MsgBox(owner);
+            return msgboxEx.Show(messageBoxText, caption, button, icon);
+        }
+
+        private readonly IWin32Window m_ownerWindow;
+        private IntPtr m_hHook;
+
+        private MsgBox(IWin32Window window)
+        {
+            m_ownerWindow = window;
+        }
+
+        private DialogResult Show(string messageBoxText,
+                string caption, MessageBoxButtons button, MessageBoxIcon icon)
+        {
+            // インスタンスハンドルの取得
+            IntPtr m_hInstance = WinAPI.GetWindowLong(m_ownerWindow.Handle, WinAPI.GWL_HINSTANCE);
+
+            // スレッドIDの取得
+            IntPtr m_ThreadID = WinAPI.GetCurrentThreadId();
+
+            // スレッドローカルフックプロシージャのインストール（WH_CBT）
+            m_hHook = WinAPI.SetWindowsHookEx(5, HookProc, m_hInstance, m_ThreadID);
+
+            // The thread-local CBT hook installed above acts when this box activates.
+            return MessageBox.Show(m_ownerWindow, messageBoxText,
+                                            caption, button, icon);
+        }
+
+        IntPtr HookProc(int nCode, IntPtr wParam, IntPtr lParam)
+        {
+            // On activation the box is centred on its owner, e.g. an owner from 0 to 800 wide and
+            // a box 300 wide give nX 250. The hook is then removed, so only this box is moved.
+            if (nCode == WinAPI.HCBT_ACTIVATE)
+            {
+                WinAPI.GetWindowRect(m_ownerWindow.Handle, out WinAPI.RECT r);
+                WinAPI.GetWindowRect(wParam, out WinAPI.RECT r2);
+
+                // メッセージボックスの位置・サイズを計算
+                int nX = r.Left + ((r.Right - r.Left) / 2) - ((r2.Right - r2.Left) / 2);
+                int nY = r.Top + ((r.Bottom - r.Top) / 2) - ((r2.Bottom - r2.Top) / 2);
+
+                // メッセージボックスを移動（SWP_NOACTIVATE付き）
+                WinAPI.SetWindowPos(wParam, 0, nX, nY, 0, 0, WinAPI.SWP_NOZORDER | WinAPI.SWP_NOSIZE | 0x0010);
+
+                // フックを解除する
+                IntPtr p = WinAPI.CallNextHookEx(m_hHook, nCode, wParam, lParam);
+                WinAPI.UnhookWindowsHookEx(m_hHook);
+                m_hHook = 0;
+                return p;
+            }
+
+            // 次のフックプロシージャを呼ぶ
+            return WinAPI.CallNextHookEx(m_hHook, nCode, wParam, lParam);
+        }
+    }
+}
