@@ -33,16 +33,57 @@ Friend Module AppRunner
     End Sub
 
     ''' <summary>
-    ''' Runs work, which opens a modal dialog, answers that dialog with answer, and returns the
-    ''' dialog's caption and message.
+    ''' Runs work, which opens modal dialogs one after another, answers each with the next of
+    ''' answers, and returns each dialog's caption and message, a line each.
     ''' </summary>
-    Friend Function UIDialog(work As Action, answer As Action(Of Form)) As String
+    Friend Function UIDialog(work As Action, ParamArray answers() As Action(Of Form)) As String
         Dim pending As IAsyncResult = MainForm().BeginInvoke(work)
-        Dim dlg As Form = WaitFor(Function() UI(Function() FindForm(Function(f) f.Modal AndAlso f.Visible)))
-        Dim text As String = UI(Function() DialogText(dlg))
-        UI(Sub() answer(dlg))
+        Dim answered As New List(Of Form), text As String = ""
+        For Each reply In answers
+            Dim dlg As Form = WaitFor(Function() UI(Function() FindForm(Function(f) f.Modal AndAlso f.Visible AndAlso Not answered.Contains(f))))
+            answered.Add(dlg)
+            text &= UI(Function() DialogText(dlg)) & vbLf
+            UI(Sub() reply(dlg))
+        Next
         MainForm().EndInvoke(pending)
         Return text
+    End Function
+
+    ' Answers Mono's file dialog: the path goes into its file name box, then Open or Save.
+    Friend Function AnswerFile(path As String) As Action(Of Form)
+        Return Sub(f)
+                   f.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                   f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+               End Sub
+    End Function
+
+    ' Raises a control's event as user input does, through its protected On... method.
+    Friend Sub Raise(c As Control, method As String, e As EventArgs)
+        c.GetType().GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, New Type() {e.GetType()}, Nothing).Invoke(c, New Object() {e})
+    End Sub
+
+    ' A new menu window (ファイル - 新規作成), its selected card's grid.
+    Friend Function NewWindow() As appron.menufrm
+        Return UI(Function()
+                      MainForm().NewToolStripMenuItem.PerformClick()
+                      Return CType(MainForm().ActiveMdiChild, appron.menufrm)
+                  End Function)
+    End Function
+
+    Friend Function Grid(child As appron.menufrm) As DataGridView
+        Return UI(Function() CType(child.MenuTab.SelectedTab.Controls(0), DataGridView))
+    End Function
+
+    ' Types value into a cell as the user does: the cell becomes current, is edited and left.
+    Friend Sub Type(g As DataGridView, col As Integer, row As Integer, value As String)
+        g.CurrentCell = g(col, row)
+        g.BeginEdit(True)
+        g.EditingControl.Text = value
+        g.EndEdit()
+    End Sub
+
+    Friend Function Row(g As DataGridView, r As Integer) As String
+        Return String.Join("|", Enumerable.Range(0, 4).Select(Function(c) CStr(g(c, r).Value)))
     End Function
 
     Friend Function Answer(result As DialogResult) As Action(Of Form)
@@ -53,6 +94,11 @@ Friend Module AppRunner
     Private Function DialogText(dlg As Form) As String
         Dim field = dlg.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
         Return dlg.Text & "|" & If(field Is Nothing, "", CStr(field.GetValue(dlg)))
+    End Function
+
+    ' The open form of type T (a form's default instance once it has been shown).
+    Friend Function OpenForm(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().First()
     End Function
 
     Private Function FindForm(match As Func(Of Form, Boolean)) As Form
