@@ -3,7 +3,7 @@ using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
 
-namespace APPRON71
+namespace APPRON70
 {
     /// <summary>
     /// Popup listing candidate foods beside the active grid cell; the chosen food's zero-based

@@ -3,7 +3,7 @@ using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
 
-namespace APPRON71
+namespace APPRON70
 {
     /// <summary>
     /// Asks for a new menu name; name holds the result for the caller.

@@ -54,6 +54,7 @@ namespace APPRON70
             dgrid.CellValidating += new DataGridViewCellValidatingEventHandler(Dgrid_CellValidating);
             dgrid.CellParsing += new DataGridViewCellParsingEventHandler(Dgrid_CellParsing);
             dgrid.MouseClick += new MouseEventHandler(Dgrid_MouseClick);
+            MonoGrid.Attach(dgrid);
             dgrid.CurrentCell = dgrid[0, 1];
             newpage.Controls.Add(dgrid);
             Parameters.tabC.Controls.Add(newpage);

@@ -163,6 +163,7 @@ def main(ver, out):
     assert max(len(f[1].encode()) for f in fs) <= 43 and len(IDX) == 171  # names fit; columns unique
     assert all(n in IDX for n in "廃棄率 鉄 銅 ﾘﾝ ｾﾚﾝ ｸﾛﾑ ｾﾘﾝ".split()) and IDX["廃棄率"] == 3  # named in code
     vals, nics = values(fs), nicknames(fs)
+    open(p("APPRON.chm"), "wb").close()  # a blank placeholder for the help text, which is not here
     if ver == "v6":
         write(p("struct.dat"), ["%s,%d,%s,%d" % h for h in HEAD] + ["%s,6,%s,%d" % c[:3] for c in COMPS[:170]])
         write(p("id.dat"), ["%s,%d" % (f[0], n) for n, f in enumerate(fs, 1)])
