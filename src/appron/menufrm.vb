@@ -148,6 +148,9 @@ Public Class menufrm
     End Sub
 
     Private Sub DataGridViewRowsRemovedEventHandler(sender As Object, e As DataGridViewRowsRemovedEventArgs)
+        ' Mono's grid also removes its rows while it is disposed, taken off its card (a window closing,
+        ' a card deleted): there is nothing to recount then.
+        If CType(sender, DataGridView).Parent Is Nothing Then Exit Sub
         Dim new_dGrid As DataGridView = MenuTab.SelectedTab.Controls(0)
         ' A pending edit is committed before recalculating.
         If new_dGrid.IsCurrentCellInEditMode Then new_dGrid.EndEdit()

@@ -43,8 +43,10 @@ Friend Module AppRunner
             Dim dlg As Form = WaitFor(Function() UI(Function() FindForm(Function(f) f.Modal AndAlso f.Visible AndAlso Not answered.Contains(f))))
             answered.Add(dlg)
             text &= UI(Function() DialogText(dlg)) & vbLf
-            UI(Sub() reply(dlg))
+            ' Not waited for: an answer may open the next dialog.
+            MainForm().BeginInvoke(Sub() reply(dlg))
         Next
+        If Not pending.AsyncWaitHandle.WaitOne(30000) Then Throw New TimeoutException(text)
         MainForm().EndInvoke(pending)
         Return text
     End Function
