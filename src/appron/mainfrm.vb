@@ -297,7 +297,7 @@ ErrEnd:
         GetTabGrid(ActiveMdiChild, flagTab, keyGrid)
         Try
             ' Copy is enabled only for this call and disabled again after it. The clipboard text
-            ' has tab-separated columns and CRLF-separated rows, the form that Paste splits.
+            ' has tab-separated columns and one row a line, the form that Paste splits.
             keyGrid.ClipboardCopyMode = DataGridViewClipboardCopyMode.EnableWithAutoHeaderText
             If keyGrid.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
                 Clipboard.SetText(keyGrid.GetClipboardContent().GetText(), TextDataFormat.Text)
@@ -316,7 +316,8 @@ ErrEnd:
         Try
             If Clipboard.ContainsData(DataFormats.Text) = True Then
                 'クリップボードの文字列を行に分割
-                Dim EachRow() As String = Split(Clipboard.GetText(), vbCrLf, -1, CompareMethod.Text)
+                ' Rows end with CRLF on Windows and LF under Mono.
+                Dim EachRow() As String = Split(Clipboard.GetText().Replace(vbCrLf, vbLf), vbLf, -1, CompareMethod.Text)
                 For i As Integer = 0 To UBound(EachRow)
                     EachCell = Split(EachRow(i), vbTab, -1, CompareMethod.Text)
                     ' Insert at the current index pushes the current row down by one. The next

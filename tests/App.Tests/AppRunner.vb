@@ -38,10 +38,11 @@ Friend Module AppRunner
     ''' </summary>
     Friend Function UIDialog(work As Action, ParamArray answers() As Action(Of Form)) As String
         Dim pending As IAsyncResult = MainForm().BeginInvoke(work)
-        Dim answered As New List(Of Form), text As String = ""
+        Dim answered As Form = Nothing, text As String = ""
         For Each reply In answers
-            Dim dlg As Form = WaitFor(Function() UI(Function() FindForm(Function(f) f.Modal AndAlso f.Visible AndAlso Not answered.Contains(f))))
-            answered.Add(dlg)
+            ' The dialog answered last may not have closed yet; one answered before may come back.
+            Dim dlg As Form = WaitFor(Function() UI(Function() FindForm(Function(f) f.Modal AndAlso f.Visible AndAlso f IsNot answered)))
+            answered = dlg
             text &= UI(Function() DialogText(dlg)) & vbLf
             ' Not waited for: an answer may open the next dialog.
             MainForm().BeginInvoke(Sub() reply(dlg))
