@@ -9,6 +9,8 @@ Imports System.Threading
 ''' </summary>
 Friend Module AppRunner
     Private main As appron.mainfrm
+    ' The first menu window as the start left it: its title, and each card's name, first column and total row.
+    Friend StartWindow As String
 
     Friend Function MainForm() As appron.mainfrm
         If main Is Nothing Then
@@ -20,16 +22,26 @@ Friend Module AppRunner
             ' The splash screen goes once the main form has loaded.
             main = WaitFor(Function() FindForm(Function(f) TypeOf f Is appron.mainfrm AndAlso f.Visible))
             WaitFor(Function() FindForm(Function(f) TypeOf f Is appron.splashfrm AndAlso f.Visible) Is Nothing)
+            StartWindow = UI(Function()
+                                 Dim child As appron.menufrm = main.MdiChildren(0)
+                                 Return child.Text & " " & String.Join(" ", child.MenuTab.TabPages.Cast(Of TabPage).Select(Function(p) p.Text & ":" & CType(p.Controls(0), DataGridView).Columns(0).Name & "," & CStr(CType(p.Controls(0), DataGridView)(1, 0).Value)))
+                             End Function)
         End If
         Return main
     End Function
 
+    ' Runs work on the program's thread; a dialog left open there fails the test, not the run.
     Friend Function UI(Of T)(work As Func(Of T)) As T
-        Return CType(MainForm().Invoke(work), T)
+        Dim pending As IAsyncResult = MainForm().BeginInvoke(work)
+        If Not pending.AsyncWaitHandle.WaitOne(30000) Then Throw New TimeoutException("a dialog is open")
+        Return CType(MainForm().EndInvoke(pending), T)
     End Function
 
     Friend Sub UI(work As Action)
-        MainForm().Invoke(work)
+        UI(Function()
+               work()
+               Return True
+           End Function)
     End Sub
 
     ''' <summary>
