@@ -78,7 +78,7 @@ Partial Class resultfrm
         Me.TotaldGrid.Name = "TotaldGrid"
         Me.TotaldGrid.ReadOnly = True
         Me.TotaldGrid.RowHeadersVisible = False
-        Me.TotaldGrid.RowTemplate.Height = 21
+        Me.TotaldGrid.RowTemplate.Height = 24
         Me.TotaldGrid.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.CellSelect
         Me.TotaldGrid.Size = New System.Drawing.Size(640, 301)
         Me.TotaldGrid.TabIndex = 5

@@ -127,6 +127,8 @@ Public Class resultfrm
             ' Row 0, the grand total, keeps a plain cell and so has no checkbox.
             For dispcount As Integer = 1 To .RowCount - 1
                 .Rows(dispcount).Cells(0) = New DataGridViewCheckBoxCell
+                ' Mono's Cells(i) = inserts the new cell rather than replacing: the pushed-on one goes.
+                .Rows(dispcount).Cells.RemoveAt(1)
                 .Rows(dispcount).Cells(0).Value = False
                 .Rows(dispcount).Cells(0).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
             Next
@@ -359,6 +361,8 @@ Public Class resultfrm
             PrintDlg.Document = PrintDocs
             ' PrintPage runs only if the user confirms the dialog.
             If PrintDlg.ShowDialog() = DialogResult.OK Then
+                ' Mono's preview leaves its own controller on the document: print through the standard one.
+                PrintDocs.PrintController = New Printing.StandardPrintController
                 PrintDocs.Print()
             End If
         Catch ex As Exception

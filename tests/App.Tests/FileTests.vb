@@ -41,8 +41,8 @@ Public Class FileTests
         Assert.Contains("このファイルはAPPRON Ver.6.0のファイルでではありません。", said)
         Assert.Equal("01001|こめ　生|200.0|28", UI(Function() Row(CType(MainForm().ActiveMdiChild, appron.menufrm).MenuTab.TabPages(0).Controls(0), 1)))
 
-        IO.File.WriteAllText(bad, "APPRONV60, 111, many" & vbCrLf)
-        said = UIDialog(Sub() MainForm().OpenToolStripMenuItem.PerformClick(), AnswerFile(bad), Answer(DialogResult.OK))
+        IO.File.WriteAllText(bad, "APPRON" & vbCrLf)
+        said = UIDialog(Sub() MainForm().OpenToolStripMenuItem.PerformClick(), AnswerFile(bad), Answer(DialogResult.OK), Answer(DialogResult.OK))
         Assert.EndsWith("APPRON Ver.6.0|献立ファイルを読み込めませんでした。" & vbLf, said)
     End Sub
 End Class

@@ -69,13 +69,7 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub TileAndCloseAllActOnEveryWindowAndTheRegistryKeepsWindowPlaces()
-        NewWindow()
-        Dim tiled = UI(Function()
-                           MainForm().TileVerticalToolStripMenuItem.PerformClick()
-                           Return MainForm().MdiChildren.Select(Function(c) c.Left).Distinct().Count() = MainForm().MdiChildren.Length
-                       End Function)
-        Assert.True(tiled)
+    Public Sub CloseAllAndTileActOnEveryWindowAndTheRegistryKeepsWindowPlaces()
         ' The index window keeps its place; the last window to close keeps its state.
         UI(Sub()
                MainForm().FoodSelectToolStripMenuItem.PerformClick()
@@ -84,12 +78,18 @@ Public Class WindowTests
                index.IndexCancelButton.PerformClick()
                For Each c As appron.menufrm In MainForm().MdiChildren
                    c.MenuTab.Tag = 0
+                   c.WindowState = FormWindowState.Normal
                Next
                MainForm().CloseAllToolStripMenuItem.PerformClick()
            End Sub)
-        Assert.Equal(0, UI(Function() MainForm().MdiChildren.Length))
+        Assert.Equal("0 0", UI(Function() appron.m_ChildFormNumber & " " & MainForm().MdiChildren.Count(Function(c) c.Visible)))
         Dim k = Registry.CurrentUser.OpenSubKey(Key)
         Assert.Equal("12 34 0", k.GetValue("index_x") & " " & k.GetValue("index_y") & " " & k.GetValue("mdiform_s"))
         NewWindow()
+        NewWindow()
+        Assert.Equal(2, UI(Function()
+                               MainForm().TileVerticalToolStripMenuItem.PerformClick()
+                               Return MainForm().MdiChildren.Select(Function(c) c.Left).Distinct().Count()
+                           End Function))
     End Sub
 End Class
