@@ -45,7 +45,8 @@ namespace APPRON70
 
         private void Button_Cancel_DispSet_Click(object sender, EventArgs e)
         {
-            Dispose();
+            // Close, not Dispose: under Mono a modal dialog that disposes itself leaves its owner disabled.
+            Close();
         }
 
         private void Button_OK_DispSet_Click(object sender, EventArgs e)
@@ -62,7 +63,7 @@ namespace APPRON70
             // If nothing changed, close without touching any grid.
             if (Parameters.disp_flag == st)
             {
-                Dispose();
+                Close();
                 return;
             }
             Parameters.disp_flag = string.Copy(st);
@@ -77,7 +78,7 @@ namespace APPRON70
                     dataGridView.Columns[j].Visible = (ch2[j] == '1');
                 }
             }
-            Dispose();
+            Close();
         }
 
         private void CheckedListBox_DispSet_KeyDown(object sender, KeyEventArgs e)

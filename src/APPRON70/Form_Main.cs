@@ -280,6 +280,7 @@ namespace APPRON70
             {
                 return;
             }
+            ActiveControl = tabControl_Main; // (Mono: see ToolStripMenuItem_CloseFile_Click)
             Parameters.tabC.TabPages.Remove(Parameters.tabC.SelectedTab);
             programs.StatusUpdate();
             Parameters.edit_flag = true;
@@ -332,6 +333,7 @@ namespace APPRON70
             thread = new Thread(ThreadMain);
             Parameters.running = true;
             thread.Start();
+            ActiveControl = tabControl_Main; // (Mono: see ToolStripMenuItem_CloseFile_Click)
             Parameters.tabC.TabPages.Clear();
             bool flag = programs.OpenFilebyName(openFileDialog_Main.FileName);
             Parameters.running = false;
@@ -394,7 +396,11 @@ namespace APPRON70
                 }
             }
             Text = "APPRON Ver.7.0";
+            // Mono moves the focus out of a removed page into the tab control, which then reads
+            // a page that is gone: the focus goes to the tab control first.
+            ActiveControl = tabControl_Main;
             Parameters.tabC.TabPages.Clear();
+            programs.StatusUpdate(); // the counts of the cards just cleared stayed on the status bar
             programs.MenuSwitch(false);
             Parameters.edit_flag = false;
         }
@@ -493,7 +499,16 @@ namespace APPRON70
 
         private void ToolStripMenuItem_Copy_Click(object sender, EventArgs e)
         {
-            Clipboard.SetDataObject(((DataGridView)Parameters.tabC.SelectedTab.Controls[0]).GetClipboardContent());
+            DataObject data = ((DataGridView)Parameters.tabC.SelectedTab.Controls[0]).GetClipboardContent();
+            // Mono's text starts each line with the hidden row header's cell and ends lines with
+            // "\n"; 貼り付け reads .NET's text, which has neither.
+            if (Type.GetType("Mono.Runtime") != null)
+            {
+                string text = System.Text.RegularExpressions.Regex.Replace((string)data.GetData(DataFormats.Text), "^\t|\n", m => m.Value == "\n" ? "\r\n" : "", System.Text.RegularExpressions.RegexOptions.Multiline);
+                data.SetData(DataFormats.Text, text);
+                data.SetData(DataFormats.UnicodeText, text);
+            }
+            Clipboard.SetDataObject(data);
         }
 
         /// <summary>

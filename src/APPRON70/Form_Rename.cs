@@ -31,12 +31,13 @@ namespace APPRON70
         {
             // An empty box keeps the previous name instead of clearing it.
             if (textBox_Rename.Text != "") name = textBox_Rename.Text;
-            this.Dispose();
+            // Close, not Dispose: under Mono a modal dialog that disposes itself leaves its owner disabled.
+            this.Close();
         }
 
         private void Button_Cancel_Rename_Click(object sender, EventArgs e)
         {
-            this.Dispose();
+            this.Close();
         }
 
         public Form_Rename()

@@ -106,7 +106,8 @@ namespace APPRON70
             dgvc.RowCount = 2;
             dgvc[1, 0].Value = "【総　計】";
             dgvc[1, 0].Style.Alignment = DataGridViewContentAlignment.MiddleCenter;
-            dgvc.Rows[0].ReadOnly = true;
+            // Row 0 is not made read-only as a row: Mono's grid then keeps even its writable check
+            // box out of edit, and its other cells are read-only through their columns.
             dgvc.Rows[0].DefaultCellStyle.BackColor = Color.Ivory;
             // The total row is read-only except for its check box, which works as select-all.
             dgvc[0, 0].ReadOnly = false;
@@ -184,6 +185,9 @@ namespace APPRON70
             handler_flag = true;
             dgvc.CellValueChanged += new DataGridViewCellEventHandler(DataGridView_Common_CellValueChanged);
             dgvc.CurrentCellDirtyStateChanged += new EventHandler(DataGridView_Common_CurrentCellDirtyStateChanged);
+            // Mono never raises CurrentCellDirtyStateChanged; a click on a check box raises
+            // CellContentClick once it has toggled, and ending the edit commits the tick.
+            dgvc.CellContentClick += (s, ev) => dgvc.EndEdit();
         }
 
         private void DataGridView_Common_CellValueChanged(object sender, DataGridViewCellEventArgs e)
@@ -976,6 +980,9 @@ namespace APPRON70
         {
             CollectionCreate();
             colIndex = 0;
+            // Mono's PrintDialog leaves the document with its status-dialog controller after OK,
+            // and Mono's preview prints with such a controller instead of its own.
+            pdoc.PrintController = Parameters.printdoc.PrintController;
             using (SelectPrintPreviewDialog spvd = new SelectPrintPreviewDialog())
             {
                 spvd.Document = pdoc;

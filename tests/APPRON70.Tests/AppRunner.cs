@@ -1,0 +1,154 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Threading;
+using System.Windows.Forms;
+using APPRON70;
+using Microsoft.Win32;
+using Xunit;
+
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
+// Starts the program through its entry point (Program.Main) on an STA thread and runs the steps
+// there. The test host's arguments reach Form_Main_Load as a menu file: its error box is answered.
+internal static class AppRunner
+{
+    private static Form_Main main;
+    private static Exception failed;
+    internal static string StartMessage;
+    private const BindingFlags Any = BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.Public;
+
+    internal static Form_Main Main()
+    {
+        if (main != null && !main.IsDisposed) return main;
+        // Program.Main takes the base folder for FileDir, which a program's has with a trailing /.
+        string dir = AppDomain.CurrentDomain.BaseDirectory.TrimEnd('/') + "/";
+        ((AppDomainSetup)typeof(AppDomain).GetProperty("SetupInformationNoCopy", Any).GetValue(AppDomain.CurrentDomain)).ApplicationBase = dir;
+        Environment.CurrentDirectory = dir;
+        Thread t = new Thread(() =>
+        {
+            try { typeof(Form_Main).Assembly.EntryPoint.Invoke(null, null); }
+            catch (Exception e) { failed = e; }
+        });
+        t.SetApartmentState(ApartmentState.STA);
+        t.IsBackground = true;
+        t.Start();
+        Form box = WaitFor(() => Find(f => true));
+        StartMessage = (string)box.Invoke((Func<string>)(() => Text(box)));
+        box.BeginInvoke((Action)(() => box.DialogResult = DialogResult.OK));
+        main = Parameters.frm_Main;
+        WaitFor(() => UI(() => Parameters.ssC.Items[1].Text != "0"));   // Form_Main_Load has ended
+        return main;
+    }
+
+    // What Form_Main's closing writes to the registry.
+    internal static readonly string[] Settings = "main_s main_x main_y main_w main_h ToolBar dispflag PrintLandScape PrintTop PrintBottom PrintLeft PrintRight".Split(' ');
+
+    // Quits (the registry gets back what closing wrote) and starts again.
+    internal static void Restart()
+    {
+        Keep(Settings, () => UI(() => { Parameters.edit_flag = false; Click("ToolStripMenuItem_Quit"); }));
+        Main();
+    }
+
+    internal static T UI<T>(Func<T> work) => (T)Main().Invoke(work);
+    internal static void UI(Action work) => Main().Invoke(work);
+
+    // Runs work, answers the modal dialogs it opens in turn; returns "caption|message" lines.
+    internal static string UIDialog(Action work, params Action<Form>[] answers)
+    {
+        IAsyncResult pending = Main().BeginInvoke(work);
+        List<Form> done = new List<Form>();
+        string said = "";
+        foreach (Action<Form> answer in answers)
+        {
+            Form f = WaitFor(() => UI(() => Find(d => !done.Contains(d))));
+            done.Add(f);
+            said += UI(() => Text(f)) + "\n";
+            Main().BeginInvoke((Action)(() => answer(f)));   // an answer may open the next dialog
+        }
+        if (!pending.AsyncWaitHandle.WaitOne(30000)) throw new TimeoutException(said);
+        Main().EndInvoke(pending);
+        return said;
+    }
+
+    internal static Action<Form> Answer(DialogResult r) => f => f.DialogResult = r;
+
+    // Mono's file dialog: the path into its file name box, then Open or Save.
+    internal static Action<Form> AnswerFile(string path) => f =>
+    {
+        f.Controls.OfType<ComboBox>().First(c => c.GetType() == typeof(ComboBox) && c.DropDownStyle == ComboBoxStyle.DropDown).Text = path;
+        f.Controls.OfType<Button>().First(b => b.Text == "Open" || b.Text == "Save").PerformClick();
+    };
+
+    internal static T Field<T>(object o, string name) => (T)o.GetType().GetField(name, Any).GetValue(o);
+    internal static void Click(string item) => Field<ToolStripItem>(Main(), item).PerformClick();
+    internal static void Raise(Control c, string on, EventArgs e) => c.GetType().GetMethod(on, Any, null, new[] { e.GetType() }, null).Invoke(c, new object[] { e });
+    internal static DataGridView Grid() => (DataGridView)Parameters.tabC.SelectedTab.Controls[0];
+
+    // Typed as a user does: the cell becomes current, is edited and left.
+    internal static void Type(DataGridView g, int col, int row, string value)
+    {
+        g.CurrentCell = g[col, row];
+        g.BeginEdit(true);
+        g.EditingControl.Text = value;
+        g.EndEdit();
+    }
+
+    internal static string Row(DataGridView g, int r, int cols = 3) => string.Join("|", Enumerable.Range(0, cols).Select(c => g[c, r].Value));
+    internal static string Status() => string.Concat(Parameters.ssC.Items.Cast<ToolStripItem>().Select(i => i.Text));
+
+    // Five empty cards: 閉じる, then 献立カード追加.
+    internal static void Fresh() => UI(() =>
+    {
+        Parameters.edit_flag = false;
+        Click("ToolStripMenuItem_CloseFile");
+        for (int i = 0; i < 5; i++) Click("ToolStripMenuItem_AddCard");
+        Parameters.edit_flag = false;
+    });
+
+    // Runs work and puts back the values of HKCU\Software\appron70 named.
+    internal static void Keep(string[] names, Action work)
+    {
+        RegistryKey key = Registry.CurrentUser.OpenSubKey("Software\\appron70");
+        object[] old = names.Select(n => key.GetValue(n)).ToArray();
+        key.Close();
+        try { work(); }
+        finally
+        {
+            using (key = Registry.CurrentUser.OpenSubKey("Software\\appron70", true))
+                for (int i = 0; i < names.Length; i++)
+                    if (old[i] == null) key.DeleteValue(names[i], false); else key.SetValue(names[i], old[i]);
+        }
+    }
+
+    // The program that this process started with marker in its command line: its id and arguments.
+    internal static (int, string[]) Child(string marker)
+    {
+        string self = System.Diagnostics.Process.GetCurrentProcess().Id.ToString();
+        return WaitFor(() => Directory.GetDirectories("/proc").Select(d => d.Substring(6)).Where(d => d.All(char.IsDigit)).Select(p =>
+        {
+            try { return File.ReadAllText("/proc/" + p + "/stat").Split(')').Last().Split(' ')[2] == self ? (int.Parse(p), File.ReadAllText("/proc/" + p + "/cmdline").Split('\0')) : ((int, string[]))default; }
+            catch (IOException) { return default; }
+        }).FirstOrDefault(c => c.Item2 != null && c.Item2.Any(a => a.Contains(marker))));
+    }
+
+    internal static T OpenForm<T>() where T : Form => Application.OpenForms.OfType<T>().FirstOrDefault();
+
+    // Mono's message box keeps its text in a field.
+    private static string Text(Form f) => f.Text + "|" + f.GetType().GetField("msgbox_text", Any)?.GetValue(f);
+
+    private static Form Find(Func<Form, bool> match) => Application.OpenForms.Cast<Form>().FirstOrDefault(f => f.Modal && f.Visible && !(f is Form_Wait) && match(f));
+
+    internal static T WaitFor<T>(Func<T> probe)
+    {
+        for (DateTime end = DateTime.Now.AddSeconds(30); DateTime.Now < end; Thread.Sleep(50))
+        {
+            T v = probe();
+            if (v != null && !v.Equals(false) && !v.Equals(default(T))) return v;
+        }
+        throw new TimeoutException(failed?.ToString());
+    }
+}
