@@ -19,11 +19,13 @@ internal static class AppRunner
     private static Exception failed;
     internal static string StartMessage;
     private const BindingFlags Any = BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.Public;
+    // What Form_Main's closing writes to the registry.
+    internal static readonly string[] Settings = "main_s main_x main_y main_w main_h ToolBar dispflag PrintLandScape PrintTop PrintBottom PrintLeft PrintRight".Split(' ');
 
     internal static Form_Main Main()
     {
         if (main != null && !main.IsDisposed) return main;
-        // Program.Main takes the base folder for FileDir, which a program's has with a trailing /.
+        // FileDir is the base folder, which a program's has with a trailing /.
         string dir = AppDomain.CurrentDomain.BaseDirectory.TrimEnd('/') + "/";
         ((AppDomainSetup)typeof(AppDomain).GetProperty("SetupInformationNoCopy", Any).GetValue(AppDomain.CurrentDomain)).ApplicationBase = dir;
         Environment.CurrentDirectory = dir;
@@ -31,9 +33,8 @@ internal static class AppRunner
         {
             try { typeof(Form_Main).Assembly.EntryPoint.Invoke(null, null); }
             catch (Exception e) { failed = e; }
-        });
+        }) { IsBackground = true };
         t.SetApartmentState(ApartmentState.STA);
-        t.IsBackground = true;
         t.Start();
         Form box = WaitFor(() => Find(f => true));
         StartMessage = (string)box.Invoke((Func<string>)(() => Text(box)));
@@ -42,9 +43,6 @@ internal static class AppRunner
         WaitFor(() => UI(() => Parameters.ssC.Items[1].Text != "0"));   // Form_Main_Load has ended
         return main;
     }
-
-    // What Form_Main's closing writes to the registry.
-    internal static readonly string[] Settings = "main_s main_x main_y main_w main_h ToolBar dispflag PrintLandScape PrintTop PrintBottom PrintLeft PrintRight".Split(' ');
 
     // Quits (the registry gets back what closing wrote) and starts again.
     internal static void Restart()
@@ -87,6 +85,9 @@ internal static class AppRunner
     internal static void Click(string item) => Field<ToolStripItem>(Main(), item).PerformClick();
     internal static void Raise(Control c, string on, EventArgs e) => c.GetType().GetMethod(on, Any, null, new[] { e.GetType() }, null).Invoke(c, new object[] { e });
     internal static DataGridView Grid() => (DataGridView)Parameters.tabC.SelectedTab.Controls[0];
+    internal static T OpenForm<T>() where T : Form => Application.OpenForms.OfType<T>().FirstOrDefault();
+    internal static string Row(DataGridView g, int r, int cols = 3) => string.Join("|", Enumerable.Range(0, cols).Select(c => g[c, r].Value));
+    internal static string Status() => string.Concat(Parameters.ssC.Items.Cast<ToolStripItem>().Select(i => i.Text));
 
     // Typed as a user does: the cell becomes current, is edited and left.
     internal static void Type(DataGridView g, int col, int row, string value)
@@ -97,19 +98,19 @@ internal static class AppRunner
         g.EndEdit();
     }
 
-    internal static string Row(DataGridView g, int r, int cols = 3) => string.Join("|", Enumerable.Range(0, cols).Select(c => g[c, r].Value));
-    internal static string Status() => string.Concat(Parameters.ssC.Items.Cast<ToolStripItem>().Select(i => i.Text));
-
-    // Five empty cards: 閉じる, then 献立カード追加.
-    internal static void Fresh() => UI(() =>
+    // Five empty cards (閉じる, then 献立カード追加), the first with the foods given.
+    internal static void Fresh() => Card();
+    internal static DataGridView Card(params string[] ids) => UI(() =>
     {
         Parameters.edit_flag = false;
         Click("ToolStripMenuItem_CloseFile");
         for (int i = 0; i < 5; i++) Click("ToolStripMenuItem_AddCard");
+        for (int r = 0; r < ids.Length; r++) Type(Grid(), 0, r + 1, ids[r]);
         Parameters.edit_flag = false;
+        return Grid();
     });
 
-    // Runs work and puts back the values of HKCU\Software\appron70 named.
+    // Runs work and puts back the values named of HKCU\Software\appron70.
     internal static void Keep(string[] names, Action work)
     {
         RegistryKey key = Registry.CurrentUser.OpenSubKey("Software\\appron70");
@@ -124,22 +125,15 @@ internal static class AppRunner
         }
     }
 
-    // The program that this process started with marker in its command line: its id and arguments.
-    internal static (int, string[]) Child(string marker)
+    // The process that this one started with marker in its command line: its id and arguments.
+    internal static (int, string[]) Child(string marker) => WaitFor(() => Directory.GetDirectories("/proc").Select(d => d.Substring(6)).Where(d => d.All(char.IsDigit)).Select(p =>
     {
-        string self = System.Diagnostics.Process.GetCurrentProcess().Id.ToString();
-        return WaitFor(() => Directory.GetDirectories("/proc").Select(d => d.Substring(6)).Where(d => d.All(char.IsDigit)).Select(p =>
-        {
-            try { return File.ReadAllText("/proc/" + p + "/stat").Split(')').Last().Split(' ')[2] == self ? (int.Parse(p), File.ReadAllText("/proc/" + p + "/cmdline").Split('\0')) : ((int, string[]))default; }
-            catch (IOException) { return default; }
-        }).FirstOrDefault(c => c.Item2 != null && c.Item2.Any(a => a.Contains(marker))));
-    }
-
-    internal static T OpenForm<T>() where T : Form => Application.OpenForms.OfType<T>().FirstOrDefault();
+        try { return File.ReadAllText("/proc/" + p + "/stat").Split(')').Last().Split(' ')[2] == System.Diagnostics.Process.GetCurrentProcess().Id + "" ? (int.Parse(p), File.ReadAllText("/proc/" + p + "/cmdline").Split('\0')) : default; }
+        catch (IOException) { return default; }
+    }).FirstOrDefault(c => c.Item2?.Any(a => a.Contains(marker)) == true));
 
     // Mono's message box keeps its text in a field.
     private static string Text(Form f) => f.Text + "|" + f.GetType().GetField("msgbox_text", Any)?.GetValue(f);
-
     private static Form Find(Func<Form, bool> match) => Application.OpenForms.Cast<Form>().FirstOrDefault(f => f.Modal && f.Visible && !(f is Form_Wait) && match(f));
 
     internal static T WaitFor<T>(Func<T> probe)

@@ -10,16 +10,6 @@ public class EditTests
     // The card's food numbers ("-" a blank row), its total weight and the status bar's foods.
     private static string Foods(DataGridView g) => string.Join(",", Enumerable.Range(1, g.RowCount - 1).Select(r => g[0, r].Value ?? "-")) + " " + g[2, 0].Value + " " + Parameters.ssC.Items[3].Text;
 
-    private static DataGridView Card(params string[] ids)
-    {
-        Fresh();
-        return UI(() =>
-        {
-            for (int r = 0; r < ids.Length; r++) Type(Grid(), 0, r + 1, ids[r]);
-            return Grid();
-        });
-    }
-
     private static void Do(DataGridView g, int row, string item)
     {
         g.CurrentCell = g[0, row];

@@ -71,9 +71,9 @@ public class FileTests
     {
         Keep(Settings, () =>
         {
-            RegistryKey key = Registry.CurrentUser.OpenSubKey("Software\\appron70");
             UI(() => Click("ToolStripMenuItem_NewFile"));
             (int id, string[] args) = Child("appron.exe");
+            RegistryKey key = Registry.CurrentUser.OpenSubKey("Software\\appron70");
             string cwd = System.Diagnostics.Process.Start(new System.Diagnostics.ProcessStartInfo("readlink", "/proc/" + id + "/cwd") { RedirectStandardOutput = true, UseShellExecute = false }).StandardOutput.ReadLine();
             System.Diagnostics.Process.GetProcessById(id).Kill();
             Assert.Equal("appron.exe " + key.GetValue("AppDir") + " " + UI(() => Main().Bounds),

@@ -10,16 +10,6 @@ using static AppRunner;
 // index and list; a right-click.
 public class GridTests
 {
-    private static DataGridView Card(params string[] ids)
-    {
-        Fresh();
-        return UI(() =>
-        {
-            for (int r = 0; r < ids.Length; r++) Type(Grid(), 0, r + 1, ids[r]);
-            return Grid();
-        });
-    }
-
     private static Action<Form> Nic(int pick, Keys key) => f =>
     {
         ListBox list = Field<ListBox>(f, "listBox_Nic");
