@@ -68,9 +68,9 @@ Public Class dispset
                             rng = tabs.TabPages(i).Controls(0)
                             Dim dgvc As New DataGridViewColumn
                             dgvc.Name = CStr(.Items(cnt))
-                            ' New columns take their cell from column 3, row 1, so each grid needs
-                            ' at least four columns and two rows.
-                            dgvc.CellTemplate = rng(3, 1)
+                            ' New columns take their cell from column 3, so each grid needs at
+                            ' least four columns; the column's template holds no value.
+                            dgvc.CellTemplate = rng.Columns(3).CellTemplate
                             dgvc.Tag = cnt + 4
                             rng.Columns.Insert(k + 3, dgvc)
                             With rng.Columns(k + 3)

@@ -30,6 +30,7 @@ Public Class mainfrm
             tmp_dflag = .GetValue("HKEY_CURRENT_USER\software\APPRONV60", "dispflag", "11101001010000000001011100100000000000010000001110001011000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000")
             'ツールバー表示状態を取得
             ToolBarToolStripMenuItem.CheckState = .GetValue("HKEY_CURRENT_USER\software\APPRONV60", "ToolBar", CheckState.Checked)
+            ToolStrip.Visible = (ToolBarToolStripMenuItem.CheckState = CheckState.Checked)
         End With
         '成分データの読み込み
         FileName = FoodDataDir & "struct.dat"
@@ -518,6 +519,7 @@ ErrEnd:
 
         If (PageSetupDlg.ShowDialog() = DialogResult.OK) Then
             resultfrm.PrintDocs.DefaultPageSettings = PageSetupDlg.PageSettings
+            resultfrm.SavePrintSettings()
         End If
     End Sub
 

@@ -227,6 +227,9 @@ Public Class menufrm
             ' cell is a non-empty weight.
             If Not ((Not (new_dGrid.CurrentCell.ColumnIndex = 2)) Or new_dGrid.CurrentCell.Value = "") AndAlso (e.ColumnIndex = new_dGrid.CurrentCell.ColumnIndex And
                 e.RowIndex = new_dGrid.CurrentCell.RowIndex) Then
+                ' Mono's click has opened the cell's editor: its text would otherwise overwrite the
+                ' weight that the calculator writes once the cell is left.
+                new_dGrid.EndEdit()
                 calculator.ShowDialog()
             End If
         End If

@@ -32,13 +32,13 @@ Public Class posfoodlistfrm
 
     Private Sub FoodListBox_DoubleClick(sender As Object, e As EventArgs) Handles FoodListBox.DoubleClick
         SelectedNicNamePos = FoodListBox.SelectedIndex
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub FoodListBox_KeyDown(sender As Object, e As KeyEventArgs) Handles FoodListBox.KeyDown
         If e.KeyCode = Keys.Escape Then
             SelectedNicNamePos = -9
-            Me.Hide()
+            Me.Close()
         ElseIf e.KeyCode = Keys.Enter Then
             ' Enter records the pick the same way as a double click.
             FoodListBox_DoubleClick(sender, e)

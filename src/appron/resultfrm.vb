@@ -191,15 +191,20 @@ Public Class resultfrm
             .SetValue("HKEY_CURRENT_USER\software\APPRONV60", "result_y", Me.Location.Y)
             .SetValue("HKEY_CURRENT_USER\software\APPRONV60", "result_w", Me.Width)
             .SetValue("HKEY_CURRENT_USER\software\APPRONV60", "result_h", Me.Height)
+        End With
+        SavePrintSettings()
+        Me.Close()
+    End Sub
 
-            ' 印刷設定を登録
+    ' 印刷設定を登録 (計算終了, and the page setup's OK): Load reads them back.
+    Friend Sub SavePrintSettings()
+        With My.Computer.Registry
             .SetValue("HKEY_CURRENT_USER\software\APPRONV60", "PrintSetLandScape", PrintDocs.DefaultPageSettings.Landscape)
             .SetValue("HKEY_CURRENT_USER\software\APPRONV60", "PrintSetTop", PrintDocs.DefaultPageSettings.Margins.Top)
             .SetValue("HKEY_CURRENT_USER\software\APPRONV60", "PrintSetBottom", PrintDocs.DefaultPageSettings.Margins.Bottom)
             .SetValue("HKEY_CURRENT_USER\software\APPRONV60", "PrintSetLeft", PrintDocs.DefaultPageSettings.Margins.Left)
             .SetValue("HKEY_CURRENT_USER\software\APPRONV60", "PrintSetRight", PrintDocs.DefaultPageSettings.Margins.Right)
         End With
-        Me.Close()
     End Sub
 
     ' [集計] - [一般集計]
@@ -996,7 +1001,7 @@ EXPEXCELERR:
                 ' 文字列の初期化
                 line = ""
                 ' Every node writes one line. "L" falls to Case Else and becomes an empty line.
-                ' Each field is followed by a comma.
+                ' Each field is followed by a comma, and values lose their thousands separators.
                 Select Case Strings.Left(node, 1)
                     Case Is = "F"                                    ' カラム見出し
                         For dispcount As Integer = 0 To dispgrid.ColumnCount - 1
@@ -1013,14 +1018,14 @@ EXPEXCELERR:
                             For dispcount As Integer = 2 To dispgrid.ColumnCount - 1
                                 ' Values are read from TotaldGrid row group + 1 at the grid's
                                 ' column index.
-                                line = line & TotaldGrid(dispcount, ingcount + 1).Value & ","
+                                line = line & Replace(TotaldGrid(dispcount, ingcount + 1).Value, ",", "") & ","
                             Next
                         Else
                             n_row = CInt(Mid(node, 2, InStr(node, "-") - 2))
                             ingcount = CInt(Strings.Right(node, Len(node) - InStr(node, "-")))
                             dispgrid = disptab.TabPages(n_row).Controls(0)
                             For dispcount As Integer = 0 To dispgrid.ColumnCount - 1
-                                line = line & dispgrid(dispcount, ingcount).Value & ","
+                                line = line & Replace(dispgrid(dispcount, ingcount).Value, ",", "") & ","
                             Next
                         End If
 
@@ -1032,7 +1037,7 @@ EXPEXCELERR:
                             dispgrid = disptab.TabPages(n_row).Controls(0)
                             ingcount = CInt(Strings.Right(node, Len(node) - InStr(node, "-")))
                             For dispcount As Integer = 0 To dispgrid.ColumnCount - 1
-                                line = line & dispgrid(dispcount, ingcount).Value & ","
+                                line = line & Replace(dispgrid(dispcount, ingcount).Value, ",", "") & ","
                             Next
                         End If
 
@@ -1047,7 +1052,7 @@ EXPEXCELERR:
                             n_cell = 0
                         End If
                         For dispcount As Integer = n_cell To TotaldGrid.ColumnCount - 1
-                            line = line & TotaldGrid(dispcount, 0).Value & ","
+                            line = line & Replace(TotaldGrid(dispcount, 0).Value, ",", "") & ","
                         Next
 
                     Case Else                                   ' その他

@@ -8,20 +8,20 @@ Imports System.Threading
 ''' default instances live.
 ''' </summary>
 Friend Module AppRunner
-    Private main As appron.mainfrm
+    Private main As appron.mainfrm, program As Thread
     ' The first menu window as the start left it: its title, and each card's name, first column and total row.
     Friend StartWindow As String
 
     Friend Function MainForm() As appron.mainfrm
         If main Is Nothing Then
             Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
-            Dim t As New Thread(Sub() GetType(appron.mainfrm).Assembly.EntryPoint.Invoke(Nothing, New Object() {New String() {}}))
-            t.SetApartmentState(ApartmentState.STA)
-            t.IsBackground = True
-            t.Start()
+            program = New Thread(Sub() GetType(appron.mainfrm).Assembly.EntryPoint.Invoke(Nothing, New Object() {New String() {}}))
+            program.SetApartmentState(ApartmentState.STA)
+            program.IsBackground = True
+            program.Start()
             ' The splash screen goes once the main form has loaded.
             main = WaitFor(Function() FindForm(Function(f) TypeOf f Is appron.mainfrm AndAlso f.Visible))
-            WaitFor(Function() FindForm(Function(f) TypeOf f Is appron.splashfrm AndAlso f.Visible) Is Nothing)
+            WaitFor(Function() UI(Function() FindForm(Function(f) TypeOf f Is appron.splashfrm AndAlso f.Visible) Is Nothing))
             StartWindow = UI(Function()
                                  Dim child As appron.menufrm = main.MdiChildren(0)
                                  Return child.Text & " " & String.Join(" ", child.MenuTab.TabPages.Cast(Of TabPage).Select(Function(p) p.Text & ":" & CType(p.Controls(0), DataGridView).Columns(0).Name & "," & CStr(CType(p.Controls(0), DataGridView)(1, 0).Value)))
@@ -29,6 +29,21 @@ Friend Module AppRunner
         End If
         Return main
     End Function
+
+    ' Quits (ファイル - 終了, no window left to ask for saving) and starts the program again.
+    Friend Sub Restart()
+        UI(Sub()
+               For Each c As appron.menufrm In MainForm().MdiChildren
+                   c.MenuTab.Tag = 0
+               Next
+               MainForm().ExitToolStripMenuItem.PerformClick()
+           End Sub)
+        program.Join(30000)
+        ' A new process counts its windows from none.
+        appron.m_ChildFormNumber = 0
+        main = Nothing
+        MainForm()
+    End Sub
 
     ' Runs work on the program's thread; a dialog left open there fails the test, not the run.
     Friend Function UI(Of T)(work As Func(Of T)) As T
@@ -116,10 +131,15 @@ Friend Module AppRunner
         Return Application.OpenForms.OfType(Of T)().First()
     End Function
 
+    ' Looked for from the tests' thread too while the program's opens forms: a look that meets a
+    ' change finds nothing.
     Private Function FindForm(match As Func(Of Form, Boolean)) As Form
-        For Each f As Form In Application.OpenForms
-            If match(f) Then Return f
-        Next
+        Try
+            For Each f As Form In Application.OpenForms
+                If match(f) Then Return f
+            Next
+        Catch ex As InvalidOperationException
+        End Try
         Return Nothing
     End Function
 

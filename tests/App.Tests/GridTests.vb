@@ -34,9 +34,11 @@ Public Class GridTests
                           Raise(list, "OnDoubleClick", EventArgs.Empty)
                       End Sub
         UIDialog(Sub() Type(g, 1, 2, "こめ"), chooser)
+        ' Once the chooser has gone, the program takes input again.
+        Dim enabled = UI(Function() MainForm().Enabled)
         ' Escape in the chooser keeps the old value.
         UIDialog(Sub() Type(g, 1, 3, "こめ"), Sub(f) Raise(CType(f, appron.posfoodlistfrm).FoodListBox, "OnKeyDown", New KeyEventArgs(Keys.Escape)))
-        Assert.Equal("01004|こめ　粉|100.0| 01002|こめ　ゆで|100.0|101 |||", UI(Function() Row(g, 1).Remove(Row(g, 1).LastIndexOf("|"c) + 1) & " " & Row(g, 2) & " " & Row(g, 3)))
+        Assert.Equal("01004|こめ　粉|100.0| 01002|こめ　ゆで|100.0|101 ||| True True", UI(Function() Row(g, 1).Remove(Row(g, 1).LastIndexOf("|"c) + 1) & " " & Row(g, 2) & " " & Row(g, 3) & " " & enabled & " " & MainForm().Enabled))
     End Sub
 
     <Fact>
@@ -61,9 +63,12 @@ Public Class GridTests
         Dim g = Grid(NewWindow())
         UI(Sub()
                Type(g, 0, 1, "01007")
+               ' The user's click on the current weight cell opens its editor under Mono.
                g.CurrentCell = g(2, 1)
+               g.BeginEdit(True)
            End Sub)
-        ' 100 × 2 = 200; less the refuse (35 %) gives 130; OK writes 130 and the row recomputes.
+        ' 100 × 2 = 200; less the refuse (35 %) gives 130; OK writes 130, the row recomputes and
+        ' keeps it once the cell is left.
         Dim keys = Sub(f As Form)
                        Dim calc = CType(f, appron.calculator)
                        For Each b In {calc.Button_M, calc.Button_2, calc.Equal_Button, calc.SubRefuseButton, calc.Enter_Button}
@@ -71,6 +76,9 @@ Public Class GridTests
                        Next
                    End Sub
         UIDialog(Sub() Raise(g, "OnCellMouseDown", New DataGridViewCellMouseEventArgs(2, 1, 1, 1, New MouseEventArgs(MouseButtons.Right, 1, 1, 1, 0))), keys)
-        Assert.Equal("01007|こめ　国産　生|130.0|343", UI(Function() Row(g, 1)))
+        Assert.Equal("01007|こめ　国産　生|130.0|343", UI(Function()
+                                                        g.CurrentCell = g(1, 1)
+                                                        Return Row(g, 1)
+                                                    End Function))
     End Sub
 End Class

@@ -141,8 +141,31 @@ Public Class ResultTests
     End Sub
 
     <Fact>
-    Public Sub CsvExportWritesCardsOrGroupsAndTheGrandTotal()
+    Public Sub PageSetupIsWhatTheResultsPrintWithAndIsKept()
         Cards({"01001", "150"})
+        Dim key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("software\APPRONV60")
+        Dim names = {"PrintSetLandScape", "PrintSetTop", "PrintSetBottom", "PrintSetLeft", "PrintSetRight"}
+        Dim stored = names.Select(Function(n) key.GetValue(n)).ToArray()
+        Try
+            UIDialog(Sub() MainForm().OptionPrintToolStripMenuItem.PerformClick(),
+                     Sub(f)
+                         CType(f.Controls.Find("radio_portrait", True)(0), RadioButton).Checked = True
+                         f.Controls.Find("textbox_left", True)(0).Text = "20"   ' mm
+                         CType(f.Controls.Find("button_ok", True)(0), Button).PerformClick()
+                     End Sub)
+            Dim seen = ""
+            Results(Sub(r) seen = r.PrintDocs.DefaultPageSettings.Landscape & " " & r.PrintDocs.DefaultPageSettings.Margins.Left)
+            Assert.Equal("False 78 False 78", seen & " " & key.GetValue("PrintSetLandScape") & " " & key.GetValue("PrintSetLeft"))
+        Finally
+            For i = 0 To names.Length - 1
+                If stored(i) Is Nothing Then key.DeleteValue(names(i), False) Else key.SetValue(names(i), stored(i))
+            Next
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CsvExportWritesCardsOrGroupsAndTheGrandTotal()
+        Cards({"01001", "1500"})
         Dim saves As New List(Of Action(Of Form))
         Dim byCard = Export("cards.csv", saves), byGroup = Export("groups.csv", saves)
         Results(Sub(r)
@@ -150,8 +173,9 @@ Public Class ResultTests
                     r.PrintMenuCalcGroup.PerformClick()
                     r.PrintMenuFileCSV.PerformClick()
                 End Sub, saves.ToArray())
-        Heads(IO.File.ReadAllLines(byCard), 0, "献立01", 2, "食品番号,食品名,重量,", 4, "01001,こめ　生,150.0,", 6, ",【 合計 】,150.0,", 9, "献立02", 42, ",【 総計 】,150.0,")
-        Heads(IO.File.ReadAllLines(byGroup), 0, "1: 穀類", 4, "01001,こめ　生,150.0,", 6, ",小計,150.0,", 9, "2: いも及びでん粉類", 14, ",小計,,", 146, ",【 総計 】,150.0,")
+        ' Values of 1,000 and more are written without their separator.
+        Heads(IO.File.ReadAllLines(byCard), 0, "献立01", 2, "食品番号,食品名,重量,", 4, "01001,こめ　生,1500.0,", 6, ",【 合計 】,1500.0,", 9, "献立02", 42, ",【 総計 】,1500.0,")
+        Heads(IO.File.ReadAllLines(byGroup), 0, "1: 穀類", 4, "01001,こめ　生,1500.0,", 6, ",小計,1500.0,", 9, "2: いも及びでん粉類", 14, ",小計,,", 146, ",【 総計 】,1500.0,")
     End Sub
 
     <Fact>

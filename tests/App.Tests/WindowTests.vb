@@ -4,15 +4,6 @@ Imports Microsoft.Win32
 Public Class WindowTests
     Private Const Key As String = "software\APPRONV60"
 
-    Private Shared Function Find(Of T As Control)(root As Control, match As Func(Of T, Boolean)) As T
-        For Each c As Control In root.Controls
-            If TypeOf c Is T AndAlso match(CType(c, T)) Then Return CType(c, T)
-            Dim inner = Find(c, match)
-            If inner IsNot Nothing Then Return inner
-        Next
-        Return Nothing
-    End Function
-
     <Fact>
     Public Sub DisplaySettingsChangeColumnsOnEveryCardAndDefaultStoresTheFlags()
         Dim child = NewWindow(), g = Grid(child)
@@ -27,7 +18,8 @@ Public Class WindowTests
                          d.ComponentsCheckedListBox.SetItemChecked(1, True)
                          d.OK_Button.PerformClick()
                      End Sub)
-            Assert.Equal("熱量 熱量 熱量 熱量 熱量 59 False", UI(Function() String.Join(" ", child.MenuTab.TabPages.Cast(Of TabPage).Select(Function(p) CType(p.Controls(0), DataGridView).Columns(3).Name)) & " " & CStr(g(3, 1).Value) & " " & g.Columns.Contains("エネルギー")))
+            ' The new column starts empty: the blank last row adds nothing to row 0.
+            Assert.Equal("熱量 熱量 熱量 熱量 熱量 59 False 59|", UI(Function() String.Join(" ", child.MenuTab.TabPages.Cast(Of TabPage).Select(Function(p) CType(p.Controls(0), DataGridView).Columns(3).Name)) & " " & CStr(g(3, 1).Value) & " " & g.Columns.Contains("エネルギー") & " " & CStr(g(3, 0).Value) & "|" & CStr(g(3, g.RowCount - 1).Value)))
             UIDialog(Sub() MainForm().OptionDisplayToolStripMenuItem.PerformClick(), Sub(f) CType(f, appron.dispset).SetDefaultButton.PerformClick())
             Assert.Equal("111001", Left(CStr(Registry.CurrentUser.OpenSubKey(Key).GetValue("dispflag")), 6))
         Finally
@@ -37,19 +29,24 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub PageSetupSetsThePrintDocumentAndToolbarTogglesAndAboutShowsTheSplashWithOK()
-        UIDialog(Sub() MainForm().OptionPrintToolStripMenuItem.PerformClick(),
-                 Sub(f)
-                     Find(Of RadioButton)(f, Function(r) r.Name = "radio_landscape").Checked = True
-                     Find(Of Button)(f, Function(b) b.Name = "button_ok").PerformClick()
-                 End Sub)
-        Assert.True(UI(Function() MainForm().PageSetupDlg.Document.DefaultPageSettings.Landscape))
-        Assert.Equal("Unchecked False Checked True", UI(Function()
-                                                            MainForm().ToolBarToolStripMenuItem.PerformClick()
-                                                            Dim off = MainForm().ToolBarToolStripMenuItem.CheckState.ToString() & " " & MainForm().ToolStrip.Visible
-                                                            MainForm().ToolBarToolStripMenuItem.PerformClick()
-                                                            Return off & " " & MainForm().ToolBarToolStripMenuItem.CheckState.ToString() & " " & MainForm().ToolStrip.Visible
-                                                        End Function))
+    Public Sub ToolbarTogglesAndStaysAsLeftAfterARestartAndAboutShowsTheSplashWithOK()
+        Dim bar = Function() MainForm().ToolBarToolStripMenuItem.CheckState.ToString() & " " & MainForm().ToolStrip.Visible
+        Dim stored = Registry.CurrentUser.CreateSubKey(Key).GetValue("ToolBar")
+        Try
+            Dim off = UI(Function()
+                             MainForm().ToolBarToolStripMenuItem.PerformClick()
+                             Return bar()
+                         End Function)
+            ' Quitting stores the toolbar's state; the next start shows it so.
+            Restart()
+            Assert.Equal("Unchecked False Unchecked False Checked True", off & " " & UI(Function()
+                                                                                      Dim after = bar()
+                                                                                      MainForm().ToolBarToolStripMenuItem.PerformClick()
+                                                                                      Return after & " " & bar()
+                                                                                  End Function))
+        Finally
+            If stored Is Nothing Then Registry.CurrentUser.OpenSubKey(Key, True).DeleteValue("ToolBar", False) Else Registry.CurrentUser.OpenSubKey(Key, True).SetValue("ToolBar", stored)
+        End Try
         Dim about = UIDialog(Sub() MainForm().AboutToolStripMenuItem.PerformClick(),
                              Sub(f)
                                  Assert.True(CType(f, appron.splashfrm).splashOKButton.Visible)
