@@ -73,7 +73,7 @@ namespace APPRON70
                 string[] commandLineArgs = Environment.GetCommandLineArgs();
                 Parameters.p_frm = this;
                 Cursor.Current = Cursors.WaitCursor;
-                // The wait dialog runs modally on its own thread, because this thread is busy with
+                // The wait dialog runs on its own thread, because this thread is busy with
                 // OpenFilebyName and cannot pump messages for it.
                 if (thread == null)
                 {
@@ -362,7 +362,9 @@ namespace APPRON70
 
         private void ThreadMain()
         {
-            new Form_Wait().ShowDialog();
+            // Mono's ShowDialog disables the open forms of every thread, racing this window's own
+            // message boxes, which left it disabled: the wait box runs the loop of its own thread.
+            Application.Run(new Form_Wait());
         }
 
         /// <summary>

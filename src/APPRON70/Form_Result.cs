@@ -722,7 +722,7 @@ namespace APPRON70
         private void ThreadMain()
         {
             Form_Wait fw = new Form_Wait();
-            fw.ShowDialog();
+            Application.Run(fw); // (Mono: see Form_Main.ThreadMain)
         }
 
 

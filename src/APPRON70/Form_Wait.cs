@@ -5,7 +5,7 @@ using System.Windows.Forms;
 namespace APPRON70
 {
     /// <summary>
-    /// "Please wait" box. Its caller shows it modally on a thread of its own while the caller's
+    /// "Please wait" box. Its caller runs it on a thread of its own while the caller's
     /// thread loads or exports, so it centres itself on Parameters.p_frm without owning it, and
     /// closes itself once the caller clears Parameters.running.
     /// </summary>

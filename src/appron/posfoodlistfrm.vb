@@ -32,6 +32,7 @@ Public Class posfoodlistfrm
 
     Private Sub FoodListBox_DoubleClick(sender As Object, e As EventArgs) Handles FoodListBox.DoubleClick
         SelectedNicNamePos = FoodListBox.SelectedIndex
+        ' Close, not Hide: under Mono a hidden modal dialog leaves its owner disabled.
         Me.Close()
     End Sub
 

@@ -16,6 +16,7 @@ using Xunit;
 internal static class AppRunner
 {
     private static Form_Main main;
+    private static Thread program;
     private static Exception failed;
     internal static string StartMessage;
     private const BindingFlags Any = BindingFlags.Instance | BindingFlags.NonPublic | BindingFlags.Public;
@@ -29,18 +30,24 @@ internal static class AppRunner
         string dir = AppDomain.CurrentDomain.BaseDirectory.TrimEnd('/') + "/";
         ((AppDomainSetup)typeof(AppDomain).GetProperty("SetupInformationNoCopy", Any).GetValue(AppDomain.CurrentDomain)).ApplicationBase = dir;
         Environment.CurrentDirectory = dir;
-        Thread t = new Thread(() =>
+        // A run that was quit ends its thread before the next starts.
+        program?.Join(30000);
+        Thread t = program = new Thread(() =>
         {
             try { typeof(Form_Main).Assembly.EntryPoint.Invoke(null, null); }
             catch (Exception e) { failed = e; }
         }) { IsBackground = true };
         t.SetApartmentState(ApartmentState.STA);
         t.Start();
-        Form box = WaitFor(() => Find(f => true));
+        // The program's thread opens forms while this one looks through them: a look that meets
+        // a change looks again.
+        Form box = WaitFor(() => { try { return Find(f => true); } catch (InvalidOperationException) { return null; } });
         StartMessage = (string)box.Invoke((Func<string>)(() => Text(box)));
         box.BeginInvoke((Action)(() => box.DialogResult = DialogResult.OK));
         main = Parameters.frm_Main;
         WaitFor(() => UI(() => Parameters.ssC.Items[1].Text != "0"));   // Form_Main_Load has ended
+        // The window is drawn, as the user sees it, before the steps begin.
+        UI(() => { Application.DoEvents(); main.Refresh(); });
         return main;
     }
 
@@ -82,7 +89,12 @@ internal static class AppRunner
     };
 
     internal static T Field<T>(object o, string name) => (T)o.GetType().GetField(name, Any).GetValue(o);
-    internal static void Click(string item) => Field<ToolStripItem>(Main(), item).PerformClick();
+    // A disabled item takes no click, as for the user (Mono's PerformClick would run it).
+    internal static void Click(string item)
+    {
+        ToolStripItem i = Field<ToolStripItem>(Main(), item);
+        if (i.Enabled) i.PerformClick();
+    }
     internal static void Raise(Control c, string on, EventArgs e) => c.GetType().GetMethod(on, Any, null, new[] { e.GetType() }, null).Invoke(c, new object[] { e });
     internal static DataGridView Grid() => (DataGridView)Parameters.tabC.SelectedTab.Controls[0];
     internal static T OpenForm<T>() where T : Form => Application.OpenForms.OfType<T>().FirstOrDefault();
@@ -98,21 +110,26 @@ internal static class AppRunner
         g.EndEdit();
     }
 
-    // Five empty cards (閉じる, then 献立カード追加), the first with the foods given.
+    // Five empty cards (閉じる, then 献立カード追加), the first with the foods given. Each click
+    // is a call of its own, as the user's are, so that the program's window catches up between
+    // them (Mono's tab control paints a page that is gone otherwise).
     internal static void Fresh() => Card();
-    internal static DataGridView Card(params string[] ids) => UI(() =>
+    internal static DataGridView Card(params string[] ids)
     {
-        Parameters.edit_flag = false;
-        Click("ToolStripMenuItem_CloseFile");
-        for (int i = 0; i < 5; i++) Click("ToolStripMenuItem_AddCard");
-        for (int r = 0; r < ids.Length; r++) Type(Grid(), 0, r + 1, ids[r]);
-        Parameters.edit_flag = false;
-        return Grid();
-    });
+        UI(() => { Parameters.edit_flag = false; Click("ToolStripMenuItem_CloseFile"); });
+        for (int i = 0; i < 5; i++) UI(() => Click("ToolStripMenuItem_AddCard"));
+        return UI(() =>
+        {
+            for (int r = 0; r < ids.Length; r++) Type(Grid(), 0, r + 1, ids[r]);
+            Parameters.edit_flag = false;
+            return Grid();
+        });
+    }
 
-    // Runs work and puts back the values named of HKCU\Software\appron70.
+    // Runs work and puts back the values named of HKCU\Software\appron70, which the program's start makes.
     internal static void Keep(string[] names, Action work)
     {
+        Main();
         RegistryKey key = Registry.CurrentUser.OpenSubKey("Software\\appron70");
         object[] old = names.Select(n => key.GetValue(n)).ToArray();
         key.Close();

@@ -20,16 +20,19 @@ public class ResultTests
     private static readonly int[] General = { 0, 1, 2, 5, 15 }, Group = { 0, 1, 4, 14 };
 
     // Fresh cards, each filled through its grid with the food numbers given (100 g each).
-    private static void Fill(params string[][] cards) => UI(() =>
+    private static void Fill(params string[][] cards)
     {
         Fresh();
-        for (int c = 0; c < cards.Length; c++)
+        UI(() =>
         {
-            Parameters.tabC.SelectedIndex = c;
-            for (int r = 0; r < cards[c].Length; r++) Type(Grid(), 0, r + 1, cards[c][r]);
-        }
-        Parameters.tabC.SelectedIndex = 0;
-    });
+            for (int c = 0; c < cards.Length; c++)
+            {
+                Parameters.tabC.SelectedIndex = c;
+                for (int r = 0; r < cards[c].Length; r++) Type(Grid(), 0, r + 1, cards[c][r]);
+            }
+            Parameters.tabC.SelectedIndex = 0;
+        });
+    }
 
     // 計算･印刷 - 献立の計算･印刷: act runs in Form_Result, then 計算終了; answers answer the
     // dialogs that act opens. Returns each dialog's caption and message.
@@ -165,7 +168,8 @@ public class ResultTests
         Thread.Sleep(5000);
         Assert.Equal(2, printed().Length);
         foreach (string text in printed().Select(t => Regex.Replace(t, " +", " ")))
-            Assert.Matches("^献立1\n食品番号 食品名 重量 熱量 .*\n.*\n01001 こめ 生 100.0 59 .*\n05002 アーモンド 乾 100.0 975 .*\n 【合 計】 200.0 1,034 ", text);
+            // pdftotext may run two close columns together.
+            Assert.Matches("^献立1\n食品番号 食品名 重量 熱量 ?.*\n.*\n01001 こめ 生 100.0 59 .*\n05002 アーモンド 乾 100.0 975 .*\n 【合 計】 200.0 ?1,034 ", text);
     }
 
     [Fact]

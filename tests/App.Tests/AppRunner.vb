@@ -126,9 +126,10 @@ Friend Module AppRunner
         Return dlg.Text & "|" & If(field Is Nothing, "", CStr(field.GetValue(dlg)))
     End Function
 
-    ' The open form of type T (a form's default instance once it has been shown).
+    ' The open form of type T (a form's default instance once it has been shown; a run before a
+    ' restart leaves its own hidden).
     Friend Function OpenForm(Of T As Form)() As T
-        Return Application.OpenForms.OfType(Of T)().First()
+        Return Application.OpenForms.OfType(Of T)().First(Function(f) f.Visible)
     End Function
 
     ' Looked for from the tests' thread too while the program's opens forms: a look that meets a
