@@ -504,7 +504,7 @@ namespace APPRON70
             DataObject data = ((DataGridView)Parameters.tabC.SelectedTab.Controls[0]).GetClipboardContent();
             // Mono's text starts each line with the hidden row header's cell and ends lines with
             // "\n"; 貼り付け reads .NET's text, which has neither.
-            if (Type.GetType("Mono.Runtime") != null)
+            if (MonoGrid.onMono)
             {
                 string text = System.Text.RegularExpressions.Regex.Replace((string)data.GetData(DataFormats.Text), "^\t|\n", m => m.Value == "\n" ? "\r\n" : "", System.Text.RegularExpressions.RegexOptions.Multiline);
                 data.SetData(DataFormats.Text, text);

@@ -13,7 +13,7 @@ namespace APPRON70
     /// </summary>
     internal static class MonoGrid
     {
-        private static readonly bool onMono = Type.GetType("Mono.Runtime") != null;
+        internal static readonly bool onMono = Type.GetType("Mono.Runtime") != null;
         private static readonly MethodInfo onCellParsing = typeof(DataGridView).GetMethod("OnCellParsing", BindingFlags.NonPublic | BindingFlags.Instance);
 
         internal static void Attach(DataGridView dgrid)

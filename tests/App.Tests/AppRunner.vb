@@ -45,6 +45,19 @@ Friend Module AppRunner
         MainForm()
     End Sub
 
+    ' Runs work and puts back the values named of HKCU\software\APPRONV60.
+    Friend Sub Keep(names() As String, work As Action)
+        Dim key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("software\APPRONV60")
+        Dim stored = names.Select(Function(n) key.GetValue(n)).ToArray()
+        Try
+            work()
+        Finally
+            For i = 0 To names.Length - 1
+                If stored(i) Is Nothing Then key.DeleteValue(names(i), False) Else key.SetValue(names(i), stored(i))
+            Next
+        End Try
+    End Sub
+
     ' Runs work on the program's thread; a dialog left open there fails the test, not the run.
     Friend Function UI(Of T)(work As Func(Of T)) As T
         Dim pending As IAsyncResult = MainForm().BeginInvoke(work)

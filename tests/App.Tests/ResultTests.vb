@@ -143,24 +143,19 @@ Public Class ResultTests
     <Fact>
     Public Sub PageSetupIsWhatTheResultsPrintWithAndIsKept()
         Cards({"01001", "150"})
-        Dim key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("software\APPRONV60")
-        Dim names = {"PrintSetLandScape", "PrintSetTop", "PrintSetBottom", "PrintSetLeft", "PrintSetRight"}
-        Dim stored = names.Select(Function(n) key.GetValue(n)).ToArray()
-        Try
-            UIDialog(Sub() MainForm().OptionPrintToolStripMenuItem.PerformClick(),
-                     Sub(f)
-                         CType(f.Controls.Find("radio_portrait", True)(0), RadioButton).Checked = True
-                         f.Controls.Find("textbox_left", True)(0).Text = "20"   ' mm
-                         CType(f.Controls.Find("button_ok", True)(0), Button).PerformClick()
-                     End Sub)
-            Dim seen = ""
-            Results(Sub(r) seen = r.PrintDocs.DefaultPageSettings.Landscape & " " & r.PrintDocs.DefaultPageSettings.Margins.Left)
-            Assert.Equal("False 78 False 78", seen & " " & key.GetValue("PrintSetLandScape") & " " & key.GetValue("PrintSetLeft"))
-        Finally
-            For i = 0 To names.Length - 1
-                If stored(i) Is Nothing Then key.DeleteValue(names(i), False) Else key.SetValue(names(i), stored(i))
-            Next
-        End Try
+        Keep({"PrintSetLandScape", "PrintSetTop", "PrintSetBottom", "PrintSetLeft", "PrintSetRight"},
+             Sub()
+                 UIDialog(Sub() MainForm().OptionPrintToolStripMenuItem.PerformClick(),
+                          Sub(f)
+                              CType(f.Controls.Find("radio_portrait", True)(0), RadioButton).Checked = True
+                              f.Controls.Find("textbox_left", True)(0).Text = "20"   ' mm
+                              CType(f.Controls.Find("button_ok", True)(0), Button).PerformClick()
+                          End Sub)
+                 Dim seen = ""
+                 Results(Sub(r) seen = r.PrintDocs.DefaultPageSettings.Landscape & " " & r.PrintDocs.DefaultPageSettings.Margins.Left)
+                 Dim key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("software\APPRONV60")
+                 Assert.Equal("False 78 False 78", seen & " " & key.GetValue("PrintSetLandScape") & " " & key.GetValue("PrintSetLeft"))
+             End Sub)
     End Sub
 
     <Fact>

@@ -8,45 +8,45 @@ Public Class WindowTests
     Public Sub DisplaySettingsChangeColumnsOnEveryCardAndDefaultStoresTheFlags()
         Dim child = NewWindow(), g = Grid(child)
         UI(Sub() Type(g, 0, 1, "01001"))
-        Dim flags = UI(Function() appron.tmp_dflag), stored = Registry.CurrentUser.CreateSubKey(Key).GetValue("dispflag")
-        Try
-            ' エネルギー (item 0) goes, 熱量 (item 1) comes.
-            UIDialog(Sub() MainForm().OptionDisplayToolStripMenuItem.PerformClick(),
-                     Sub(f)
-                         Dim d = CType(f, appron.dispset)
-                         d.ComponentsCheckedListBox.SetItemChecked(0, False)
-                         d.ComponentsCheckedListBox.SetItemChecked(1, True)
-                         d.OK_Button.PerformClick()
-                     End Sub)
-            ' The new column starts empty: the blank last row adds nothing to row 0.
-            Assert.Equal("熱量 熱量 熱量 熱量 熱量 59 False 59|", UI(Function() String.Join(" ", child.MenuTab.TabPages.Cast(Of TabPage).Select(Function(p) CType(p.Controls(0), DataGridView).Columns(3).Name)) & " " & CStr(g(3, 1).Value) & " " & g.Columns.Contains("エネルギー") & " " & CStr(g(3, 0).Value) & "|" & CStr(g(3, g.RowCount - 1).Value)))
-            UIDialog(Sub() MainForm().OptionDisplayToolStripMenuItem.PerformClick(), Sub(f) CType(f, appron.dispset).SetDefaultButton.PerformClick())
-            Assert.Equal("111001", Left(CStr(Registry.CurrentUser.OpenSubKey(Key).GetValue("dispflag")), 6))
-        Finally
-            UI(Sub() appron.tmp_dflag = flags)
-            If stored Is Nothing Then Registry.CurrentUser.OpenSubKey(Key, True).DeleteValue("dispflag", False) Else Registry.CurrentUser.OpenSubKey(Key, True).SetValue("dispflag", stored)
-        End Try
+        Dim flags = UI(Function() appron.tmp_dflag)
+        Keep({"dispflag"},
+             Sub()
+                 Try
+                     ' エネルギー (item 0) goes, 熱量 (item 1) comes.
+                     UIDialog(Sub() MainForm().OptionDisplayToolStripMenuItem.PerformClick(),
+                              Sub(f)
+                                  Dim d = CType(f, appron.dispset)
+                                  d.ComponentsCheckedListBox.SetItemChecked(0, False)
+                                  d.ComponentsCheckedListBox.SetItemChecked(1, True)
+                                  d.OK_Button.PerformClick()
+                              End Sub)
+                     ' The new column starts empty: the blank last row adds nothing to row 0.
+                     Assert.Equal("熱量 熱量 熱量 熱量 熱量 59 False 59|", UI(Function() String.Join(" ", child.MenuTab.TabPages.Cast(Of TabPage).Select(Function(p) CType(p.Controls(0), DataGridView).Columns(3).Name)) & " " & CStr(g(3, 1).Value) & " " & g.Columns.Contains("エネルギー") & " " & CStr(g(3, 0).Value) & "|" & CStr(g(3, g.RowCount - 1).Value)))
+                     UIDialog(Sub() MainForm().OptionDisplayToolStripMenuItem.PerformClick(), Sub(f) CType(f, appron.dispset).SetDefaultButton.PerformClick())
+                     Assert.Equal("111001", Left(CStr(Registry.CurrentUser.OpenSubKey(Key).GetValue("dispflag")), 6))
+                 Finally
+                     UI(Sub() appron.tmp_dflag = flags)
+                 End Try
+             End Sub)
     End Sub
 
     <Fact>
     Public Sub ToolbarTogglesAndStaysAsLeftAfterARestartAndAboutShowsTheSplashWithOK()
         Dim bar = Function() MainForm().ToolBarToolStripMenuItem.CheckState.ToString() & " " & MainForm().ToolStrip.Visible
-        Dim stored = Registry.CurrentUser.CreateSubKey(Key).GetValue("ToolBar")
-        Try
-            Dim off = UI(Function()
-                             MainForm().ToolBarToolStripMenuItem.PerformClick()
-                             Return bar()
-                         End Function)
-            ' Quitting stores the toolbar's state; the next start shows it so.
-            Restart()
-            Assert.Equal("Unchecked False Unchecked False Checked True", off & " " & UI(Function()
-                                                                                      Dim after = bar()
-                                                                                      MainForm().ToolBarToolStripMenuItem.PerformClick()
-                                                                                      Return after & " " & bar()
-                                                                                  End Function))
-        Finally
-            If stored Is Nothing Then Registry.CurrentUser.OpenSubKey(Key, True).DeleteValue("ToolBar", False) Else Registry.CurrentUser.OpenSubKey(Key, True).SetValue("ToolBar", stored)
-        End Try
+        Keep({"ToolBar"},
+             Sub()
+                 Dim off = UI(Function()
+                                  MainForm().ToolBarToolStripMenuItem.PerformClick()
+                                  Return bar()
+                              End Function)
+                 ' Quitting stores the toolbar's state; the next start shows it so.
+                 Restart()
+                 Assert.Equal("Unchecked False Unchecked False Checked True", off & " " & UI(Function()
+                                                                                           Dim after = bar()
+                                                                                           MainForm().ToolBarToolStripMenuItem.PerformClick()
+                                                                                           Return after & " " & bar()
+                                                                                       End Function))
+             End Sub)
         Dim about = UIDialog(Sub() MainForm().AboutToolStripMenuItem.PerformClick(),
                              Sub(f)
                                  Assert.True(CType(f, appron.splashfrm).splashOKButton.Visible)
