@@ -512,7 +512,8 @@ ErrEnd:
     Private Sub OptionPrintToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OptionPrintToolStripMenuItem.Click
         With PageSetupDlg
             .EnableMetric = True
-            ' The document's current settings are edited and copied back only on OK.
+            ' The kept settings, which the results print with, are edited and copied back only on OK.
+            resultfrm.LoadPrintSettings()
             .PageSettings = resultfrm.PrintDocs.DefaultPageSettings
             .Document = resultfrm.PrintDocs
         End With

@@ -165,8 +165,14 @@ Public Class resultfrm
                                                    CType(.GetValue("HKEY_CURRENT_USER\software\APPRONV60", "result_y", 125), Integer))
             Me.Width = CType(.GetValue("HKEY_CURRENT_USER\software\APPRONV60", "result_w", 657), Integer)
             Me.Height = CType(.GetValue("HKEY_CURRENT_USER\software\APPRONV60", "result_h", 391), Integer)
+        End With
+        LoadPrintSettings()
 
-            ' 印刷設定読込み
+    End Sub
+
+    ' 印刷設定読込み (Load, and the page setup before it opens): SavePrintSettings writes them.
+    Friend Sub LoadPrintSettings()
+        With My.Computer.Registry
             PrintDocs.DefaultPageSettings.Landscape =
                 CType(.GetValue("HKEY_CURRENT_USER\software\APPRONV60", "PrintSetLandScape", Boolean.TrueString), Boolean)
             ' Margins are stored in hundredths of an inch and default to 59 on each side.

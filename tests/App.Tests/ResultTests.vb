@@ -142,19 +142,27 @@ Public Class ResultTests
 
     <Fact>
     Public Sub PageSetupIsWhatTheResultsPrintWithAndIsKept()
-        Cards({"01001", "150"})
         Keep({"PrintSetLandScape", "PrintSetTop", "PrintSetBottom", "PrintSetLeft", "PrintSetRight"},
              Sub()
+                 Dim shown = ""
                  UIDialog(Sub() MainForm().OptionPrintToolStripMenuItem.PerformClick(),
                           Sub(f)
-                              CType(f.Controls.Find("radio_portrait", True)(0), RadioButton).Checked = True
+                              CType(f.Controls.Find("radio_landscape", True)(0), RadioButton).Checked = True
                               f.Controls.Find("textbox_left", True)(0).Text = "20"   ' mm
                               CType(f.Controls.Find("button_ok", True)(0), Button).PerformClick()
                           End Sub)
+                 ' The next run's page setup shows what was kept, before the results have been opened.
+                 Restart()
+                 UIDialog(Sub() MainForm().OptionPrintToolStripMenuItem.PerformClick(),
+                          Sub(f)
+                              shown = CType(f.Controls.Find("radio_landscape", True)(0), RadioButton).Checked & " " & f.Controls.Find("textbox_left", True)(0).Text
+                              CType(f.Controls.Find("button_ok", True)(0), Button).PerformClick()
+                          End Sub)
+                 Cards({"01001", "150"})
                  Dim seen = ""
                  Results(Sub(r) seen = r.PrintDocs.DefaultPageSettings.Landscape & " " & r.PrintDocs.DefaultPageSettings.Margins.Left)
                  Dim key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("software\APPRONV60")
-                 Assert.Equal("False 78 False 78", seen & " " & key.GetValue("PrintSetLandScape") & " " & key.GetValue("PrintSetLeft"))
+                 Assert.Equal("True 20 True 78 True 78", shown & " " & seen & " " & key.GetValue("PrintSetLandScape") & " " & key.GetValue("PrintSetLeft"))
              End Sub)
     End Sub
 
