@@ -62,6 +62,19 @@ Public Class ResultTests
         Return path
     End Function
 
+    ' Exports through the results' menu item by card, then by group (集計 - グループ別), and returns
+    ' both files' lines.
+    Private Shared Function ExportByCardAndByGroup(extension As String, item As Func(Of appron.resultfrm, ToolStripMenuItem)) As String()()
+        Dim saves As New List(Of Action(Of Form))
+        Dim byCard = Export("cards." & extension, saves), byGroup = Export("groups." & extension, saves)
+        Results(Sub(r)
+                    item(r).PerformClick()
+                    r.PrintMenuCalcGroup.PerformClick()
+                    item(r).PerformClick()
+                End Sub, saves.ToArray())
+        Return {IO.File.ReadAllLines(byCard), IO.File.ReadAllLines(byGroup)}
+    End Function
+
     ' Lines at (index, beginning) pairs, each cut to the length of the beginning it is compared with.
     Private Shared Sub Heads(lines() As String, ParamArray want() As Object)
         Dim at = Enumerable.Range(0, want.Length \ 2)
@@ -169,32 +182,20 @@ Public Class ResultTests
     <Fact>
     Public Sub CsvExportWritesCardsOrGroupsAndTheGrandTotal()
         Cards({"01001", "1500"})
-        Dim saves As New List(Of Action(Of Form))
-        Dim byCard = Export("cards.csv", saves), byGroup = Export("groups.csv", saves)
-        Results(Sub(r)
-                    r.PrintMenuFileCSV.PerformClick()
-                    r.PrintMenuCalcGroup.PerformClick()
-                    r.PrintMenuFileCSV.PerformClick()
-                End Sub, saves.ToArray())
+        Dim files = ExportByCardAndByGroup("csv", Function(r) r.PrintMenuFileCSV)
         ' Values of 1,000 and more are written without their separator.
-        Heads(IO.File.ReadAllLines(byCard), 0, "献立01", 2, "食品番号,食品名,重量,", 4, "01001,こめ　生,1500.0,", 6, ",【 合計 】,1500.0,", 9, "献立02", 42, ",【 総計 】,1500.0,")
-        Heads(IO.File.ReadAllLines(byGroup), 0, "1: 穀類", 4, "01001,こめ　生,1500.0,", 6, ",小計,1500.0,", 9, "2: いも及びでん粉類", 14, ",小計,,", 146, ",【 総計 】,1500.0,")
+        Heads(files(0), 0, "献立01", 2, "食品番号,食品名,重量,", 4, "01001,こめ　生,1500.0,", 6, ",【 合計 】,1500.0,", 9, "献立02", 42, ",【 総計 】,1500.0,")
+        Heads(files(1), 0, "1: 穀類", 4, "01001,こめ　生,1500.0,", 6, ",小計,1500.0,", 9, "2: いも及びでん粉類", 14, ",小計,,", 146, ",【 総計 】,1500.0,")
     End Sub
 
     <Fact>
     Public Sub ExcelExportWritesFoodFormulasSubtotalsAndTheGrandTotal()
         Cards({"01001", "150"}, {"05002", "50"})
-        Dim saves As New List(Of Action(Of Form))
-        Dim byCard = Export("cards.xlsx", saves), byGroup = Export("groups.xlsx", saves)
-        Results(Sub(r)
-                    r.PrintMenuFileExcel.PerformClick()
-                    r.PrintMenuCalcGroup.PerformClick()
-                    r.PrintMenuFileExcel.PerformClick()
-                End Sub, saves.ToArray())
+        Dim files = ExportByCardAndByGroup("xlsx", Function(r) r.PrintMenuFileExcel)
         ' The Excel stand-in writes each cell as given, formulas too, a line a row, tabs between.
-        Heads(IO.File.ReadAllLines(byCard).Select(Function(l) l.Replace(vbTab, "|")).ToArray(), 0, "献立01|", 1, "食品番号|食品名|重量|", 2, "||g|kcal|", 3, "01001|こめ　生|150.0|=RC[-1]*14/100|",
+        Heads(files(0).Select(Function(l) l.Replace(vbTab, "|")).ToArray(), 0, "献立01|", 1, "食品番号|食品名|重量|", 2, "||g|kcal|", 3, "01001|こめ　生|150.0|=RC[-1]*14/100|",
               4, "|(小計)|=sum(R[-1]C:R[-1]C)|", 6, "献立02|", 27, "|《総計》|= +C5+C11+C16+C21+C26|")
-        Heads(IO.File.ReadAllLines(byGroup).Select(Function(l) l.Replace(vbTab, "|")).ToArray(), 0, "1|穀類|", 3, "01001|こめ　生|150.0|", 4, "|(小計)|=sum(R[-1]C:R[-1]C)|",
+        Heads(files(1).Select(Function(l) l.Replace(vbTab, "|")).ToArray(), 0, "1|穀類|", 3, "01001|こめ　生|150.0|", 4, "|(小計)|=sum(R[-1]C:R[-1]C)|",
               6, "2|いも及びでん粉類|", 9, "|(小計)|0|", 24, "05002|", 92, "|《総計》|= +C5+C10+C15+C20+C26+C31")
     End Sub
 
