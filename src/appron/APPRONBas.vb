@@ -71,6 +71,7 @@ Module appronbas
         FileClose(1)
         Exit Sub
 Errhandle:
+        FileClose(1)
         MsgBox("食品成分値を読み込めませんでした。", MsgBoxStyle.Exclamation, "APPRON Ver.6.0")
     End Sub
     Function IDtoNum(ByVal ID As String) As Long
@@ -348,6 +349,7 @@ Errhandle:
         mstrm.Close()
         Return True
 Errhandle:
+        If mstrm IsNot Nothing Then mstrm.Close()
         MsgBox("献立ファイルを保存できませんでした。", MsgBoxStyle.Exclamation, "APPRON Ver.6.0")
         Return False
     End Function

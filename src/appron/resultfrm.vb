@@ -232,11 +232,10 @@ Public Class resultfrm
         Dim dispgrid As New DataGridView
         Dim disptabcount As Integer
 
-        ' 18 food groups, indexes 0 to 17, named by the first 18 items of indexfrm.IndexListBox.
-        ReDim PProcg(17)
-
         ' 一般集計の場合のみ実行
         If dispState = True Then
+            ' 18 food groups, indexes 0 to 17, named by the first 18 items of indexfrm.IndexListBox.
+            ReDim PProcg(17)
 
             ' 待機メッセージ表示
             WaitingMsgfrm.TopMost = True
@@ -942,6 +941,8 @@ lnext:
             xls = Nothing
             WaitingMsgfrm.Dispose()
             MsgBox("Excelファイルに保存しました。", MsgBoxStyle.Information, "APPRON Ver.6.0")
+        Else
+            xls.Quit()
         End If
 
         ' ダイアログ破棄
@@ -953,6 +954,9 @@ EXPEXCELERR:
         MsgBox("Excelファイルの出力に失敗しました。", MsgBoxStyle.Exclamation, "APPRON Ver.6.0")
         ' ダイアログ破棄
         FD.Dispose()
+        ' The unsaved workbook is dropped without Excel asking, and Excel ends.
+        xls.DisplayAlerts = False
+        xls.Quit()
         xlsAppSheet = Nothing
         xls = Nothing
         WaitingMsgfrm.Dispose()
@@ -1081,6 +1085,7 @@ EXPEXCELERR:
         ' 例外時、警告出力処理
 EXPCSVERR:
         MsgBox("CSVファイルの出力に失敗しました。", MsgBoxStyle.Exclamation, "APPRON Ver.6.0")
+        If objWriter IsNot Nothing Then objWriter.Close()
         FD.Dispose()
         WaitingMsgfrm.Dispose()
     End Sub
@@ -1185,8 +1190,8 @@ EXPCSVERR:
                             OneFoodGet(IDtoNum(dispgrid(0, itemcount).Value), fpdata)
                             For dispcount = 0 To 14
                                 ' Column 2 holds the amount. Each value adds amount × Comp / 100,
-                                ' so 150 and 2.0 add 3.0.
-                                groupdata(dispcount) += (fpdata.Comp(comparray(dispcount)) * gckey / 100)
+                                ' so 150 and 2.0 add 3.0; a missing value (-1) adds nothing.
+                                If fpdata.Comp(comparray(dispcount)) <> -1 Then groupdata(dispcount) += (fpdata.Comp(comparray(dispcount)) * gckey / 100)
                             Next
                         End If
                     Next

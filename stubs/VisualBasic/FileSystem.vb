@@ -47,7 +47,9 @@ Public Module FileSystem
         Next
     End Sub
 
+    ' A number that is not open is passed over, as the library does.
     Public Sub FileClose(ByVal FileNumber As Integer)
+        If Not OpenFiles.ContainsKey(FileNumber) Then Exit Sub
         OpenFiles(FileNumber).Key.Close()
         OpenFiles.Remove(FileNumber)
     End Sub

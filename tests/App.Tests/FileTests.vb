@@ -25,6 +25,31 @@ Public Class FileTests
     End Sub
 
     <Fact>
+    Public Sub ASaveThatFailsSaysSoAndLeavesTheFileToTheNextSave()
+        ' A pasted unknown number puts back the value of the cell edited last, here a food's name,
+        ' into the new row's number and weight: a weight that cannot be saved.
+        Dim child = NewWindow(), g = Grid(child), path = TempFile()
+        UI(Sub()
+               Type(g, 0, 1, "01001")
+               Type(g, 1, 1, "こめこ")
+               g.CurrentCell = g(0, 2)
+               Clipboard.SetText("99999" & vbTab & vbTab & "100")
+           End Sub)
+        UIDialog(Sub() MainForm().PasteToolStripMenuItem.PerformClick(), Answer(DialogResult.OK))
+        Dim said = UIDialog(Sub() MainForm().SaveToolStripMenuItem.PerformClick(), AnswerFile(path), Answer(DialogResult.OK))
+        Assert.EndsWith("APPRON Ver.6.0|献立ファイルを保存できませんでした。" & vbLf, said)
+        ' What was written before the failure is in the file, and once the row has gone the same
+        ' file takes the menu.
+        Assert.StartsWith("APPRONV60, ", IO.File.ReadAllText(path))
+        UIDialog(Sub()
+                     g.CurrentCell = g(1, 2)
+                     MainForm().FoodDeleteToolStripMenuItem.PerformClick()
+                 End Sub, Answer(DialogResult.OK))
+        UIDialog(Sub() MainForm().SaveToolStripMenuItem.PerformClick(), AnswerFile(path), Answer(DialogResult.OK))
+        Assert.Equal({"献立01, 1, 01004, 100, ", "献立02, 0, "}, IO.File.ReadAllLines(path).Skip(1).Take(2))
+    End Sub
+
+    <Fact>
     Public Sub OpenReadsV60FilesOlderFilesAfterTheWarningAndRefusesUnreadableOnes()
         Dim v60 = TempFile(), old = TempFile(), bad = TempFile()
         IO.File.WriteAllText(v60, "APPRONV60, 1110100101" & New String("0"c, 163) & ", 2" & vbCrLf & "朝食, 3, 01001, 50, , 0, 01002, 100, " & vbCrLf & "昼食, 0, " & vbCrLf)

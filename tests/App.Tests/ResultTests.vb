@@ -62,13 +62,14 @@ Public Class ResultTests
         Return path
     End Function
 
-    ' Exports through the results' menu item by card, then by group (集計 - グループ別), and returns
-    ' both files' lines.
+    ' Exports through the results' menu item by card, then by group (集計 - 群別集計, chosen twice:
+    ' the second time changes nothing), and returns both files' lines.
     Private Shared Function ExportByCardAndByGroup(extension As String, item As Func(Of appron.resultfrm, ToolStripMenuItem)) As String()()
         Dim saves As New List(Of Action(Of Form))
         Dim byCard = Export("cards." & extension, saves), byGroup = Export("groups." & extension, saves)
         Results(Sub(r)
                     item(r).PerformClick()
+                    r.PrintMenuCalcGroup.PerformClick()
                     r.PrintMenuCalcGroup.PerformClick()
                     item(r).PerformClick()
                 End Sub, saves.ToArray())
@@ -201,7 +202,8 @@ Public Class ResultTests
 
     <Fact>
     Public Sub QrExportEncodesQrTxtTheTitleAndTheFifteenSums()
-        Cards({"01001", "100", "05002", "100"})
+        ' 01006 has no value for iron (鉄): it adds nothing to that sum.
+        Cards({"01001", "100", "05002", "100", "01006", "100"})
         Dim saves As New List(Of Action(Of Form)), totals As New Dictionary(Of String, String)
         Dim jpg = Export("menu.jpg", saves)
         Results(Sub(r)
