@@ -539,7 +539,10 @@ namespace APPRON70
                     {
                     "\r\n"
                     };
-                    string[] array = Clipboard.GetText().Split(separator, StringSplitOptions.None);
+                    string text = Clipboard.GetText();
+                    // A spreadsheet's copy ends its last line with a line break, which starts no
+                    // further line.
+                    string[] array = (text.EndsWith("\r\n") ? text.Remove(text.Length - 2) : text).Split(separator, StringSplitOptions.None);
                     // Text with no line break, a single line, is ignored without any message.
                     if (array.Length >= 2)
                     {

@@ -1261,13 +1261,18 @@ namespace APPRON70
                     }
                     colIndex++;
                     // The check comes after colIndex is advanced, so the row that crossed the
-                    // limit counts as printed and the next page starts at the next entry.
-                    if (ypoint > pheight)
+                    // limit counts as printed and the next page starts at the next entry; after
+                    // the last entry no page follows.
+                    if (ypoint > pheight && colIndex < collectors.Count)
                     {
+                        rgFont.Dispose();
+                        hdFont.Dispose();
                         e.HasMorePages = true;
                         return;
                     }
                 }
+                rgFont.Dispose();
+                hdFont.Dispose();
             }
             catch(Exception ex)
             {

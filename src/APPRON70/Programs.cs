@@ -77,6 +77,7 @@ namespace APPRON70
             {
                 Form_Calculator frm_Calculator = new Form_Calculator();
                 frm_Calculator.ShowDialog();
+                frm_Calculator.Dispose();
             }
             else
             {
@@ -484,6 +485,8 @@ namespace APPRON70
     public class MsgBox
     {
         private IntPtr m_hHook = IntPtr.Zero;
+        // The hook's delegate, kept for as long as the box is open: native code calls it.
+        private WinAPI.HOOKPROC m_hookProc;
         private readonly IWin32Window m_ownerWindow;
         private MsgBox(IWin32Window window)
         {
@@ -502,8 +505,11 @@ namespace APPRON70
             // the message box window being activated.
             IntPtr handle = WinAPI.GetWindowLong(m_ownerWindow.Handle, WinAPI.GWLP_HINSTANCE);
             IntPtr threadId = WinAPI.GetCurrentThreadId();
-            m_hHook = WinAPI.SetWindowsHookEx(WinAPI.HHOOK.WH_CBT, HookProc, handle, threadId);//メッセージフック
-            return MessageBox.Show(m_ownerWindow, messageBoxText, caption, button, icon);
+            m_hookProc = HookProc;
+            m_hHook = WinAPI.SetWindowsHookEx(WinAPI.HHOOK.WH_CBT, m_hookProc, handle, threadId);//メッセージフック
+            DialogResult result = MessageBox.Show(m_ownerWindow, messageBoxText, caption, button, icon);
+            GC.KeepAlive(m_hookProc);
+            return result;
         }
 
         private IntPtr HookProc(int nCode, IntPtr wParam, IntPtr lParam)
