@@ -16,6 +16,8 @@ namespace APPRON71
 
         private readonly IWin32Window m_ownerWindow;
         private IntPtr m_hHook;
+        // The hook's delegate, kept for as long as the box is open: native code calls it.
+        private WinAPI.HOOKPROC m_hookProc;
 
         private MsgBox(IWin32Window window)
         {
@@ -32,11 +34,14 @@ namespace APPRON71
             IntPtr m_ThreadID = WinAPI.GetCurrentThreadId();
 
             // スレッドローカルフックプロシージャのインストール（WH_CBT）
-            m_hHook = WinAPI.SetWindowsHookEx(5, HookProc, m_hInstance, m_ThreadID);
+            m_hookProc = HookProc;
+            m_hHook = WinAPI.SetWindowsHookEx(5, m_hookProc, m_hInstance, m_ThreadID);
 
             // The thread-local CBT hook installed above acts when this box activates.
-            return MessageBox.Show(m_ownerWindow, messageBoxText,
+            DialogResult result = MessageBox.Show(m_ownerWindow, messageBoxText,
                                             caption, button, icon);
+            GC.KeepAlive(m_hookProc);
+            return result;
         }
 
         IntPtr HookProc(int nCode, IntPtr wParam, IntPtr lParam)

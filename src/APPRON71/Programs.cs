@@ -145,6 +145,7 @@ namespace APPRON71
             {
                 Form_Calculator frm_Cal = new Form_Calculator();
                 frm_Cal.ShowDialog();
+                frm_Cal.Dispose();
             }
         }
 
