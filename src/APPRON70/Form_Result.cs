@@ -1265,10 +1265,8 @@ namespace APPRON70
                     // the last entry no page follows.
                     if (ypoint > pheight && colIndex < collectors.Count)
                     {
-                        rgFont.Dispose();
-                        hdFont.Dispose();
                         e.HasMorePages = true;
-                        return;
+                        break;
                     }
                 }
                 rgFont.Dispose();
