@@ -66,16 +66,16 @@ namespace APPRON70
                 Close();
                 return;
             }
-            Parameters.disp_flag = string.Copy(st);
-            char[] ch2 = Parameters.disp_flag.ToCharArray();
+            Parameters.disp_flag = st;
+            char[] flags = Parameters.disp_flag.ToCharArray();
             // Flag j sets column j in every tab's grid. Each tab's first control must be a
             // DataGridView with no more columns than there are flags.
             for (int i = 0; i < Parameters.tabC.TabCount; i++)
             {
-                DataGridView dataGridView = (DataGridView)(Parameters.tabC.TabPages[i].Controls[0]);
+                DataGridView dataGridView = (DataGridView)Parameters.tabC.TabPages[i].Controls[0];
                 for (int j = 0; j < dataGridView.ColumnCount; j++)
                 {
-                    dataGridView.Columns[j].Visible = (ch2[j] == '1');
+                    dataGridView.Columns[j].Visible = (flags[j] == '1');
                 }
             }
             Close();

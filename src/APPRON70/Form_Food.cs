@@ -31,12 +31,12 @@ namespace APPRON70
             {
                 idx = value;
                 listBox_Food.Items.Clear();
-                int num = 0;
+                int start = 0;
                 for (int i = 0; i < idx; i++)
                 {
-                    num += Parameters.GroupNum[i];
+                    start += Parameters.GroupNum[i];
                 }
-                for (int i = num; i < num + Parameters.GroupNum[idx]; i++)
+                for (int i = start; i < start + Parameters.GroupNum[idx]; i++)
                 {
                     listBox_Food.Items.Add(Parameters.FoodName[i]);
                 }
@@ -75,7 +75,7 @@ namespace APPRON70
         private void ListBox_Food_DoubleClick(object sender, EventArgs e)
         {
             Programs programs = new Programs();
-            DataGridView dataGridView = (DataGridView)(Parameters.tabC.SelectedTab.Controls[0]);
+            DataGridView dataGridView = (DataGridView)Parameters.tabC.SelectedTab.Controls[0];
             if (listBox_Food.SelectedIndex == -1)
             {
                 return;

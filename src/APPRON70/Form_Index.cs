@@ -70,7 +70,6 @@ namespace APPRON70
 
         private void Form_Index_FormClosing(object sender, FormClosingEventArgs e)
         {
-            new Programs();
             // Close the food window first so that it saves its own placement and disposes itself.
             if (Parameters.frm_food != null && !Parameters.frm_food.IsDisposed)
             {

@@ -47,12 +47,12 @@ namespace APPRON70
             : (((int)registryKey.GetValue("main_s", 0) == 1)
             ? FormWindowState.Minimized
             : FormWindowState.Maximized);
-            int num = (int)registryKey.GetValue("main_x", 100);
-            int num2 = (int)registryKey.GetValue("main_y", 100);
+            int x = (int)registryKey.GetValue("main_x", 100);
+            int y = (int)registryKey.GetValue("main_y", 100);
             // When process_flag is set, the window is offset by 20 px on each axis. A stored
             // position of (100,100) becomes (120,120), so a second window does not sit exactly on
             // top of the first.
-            Location = new Point((Parameters.process_flag ? (num + 20) : num), (Parameters.process_flag ? (num2 + 20) : num2));
+            Location = new Point((Parameters.process_flag ? (x + 20) : x), (Parameters.process_flag ? (y + 20) : y));
             Width = (int)registryKey.GetValue("main_w", 800);
             Height = (int)registryKey.GetValue("main_h", 600);
             toolStrip_Main.Visible = ((int)registryKey.GetValue("ToolBar", 1) == 1);
@@ -99,14 +99,14 @@ namespace APPRON70
                 // Existing cards are cleared before loading so that the file's cards are not
                 // appended to old ones.
                 Parameters.tabC.TabPages.Clear();
-                bool flag = programs.OpenFilebyName(commandLineArgs[1]);
+                bool opened = programs.OpenFilebyName(commandLineArgs[1]);
                 Parameters.running = false;
                 // Join waits for the wait dialog's thread to end after running is cleared, so the
                 // cursor and title are updated only once it is gone.
                 thread.Join();
                 thread = null;
                 Cursor.Current = Cursors.Default;
-                if (flag)
+                if (opened)
                 {
                     // The title doubles as the current file path. SaveFile strips this prefix back
                     // off, so both literals must stay identical.
@@ -118,17 +118,17 @@ namespace APPRON70
                     // On a failed load the title has no path, which makes a later Save behave as
                     // Save As.
                     MsgBox.Show(this, "献立ファイルを読み込めませんでした。", "ファイルを開く", MessageBoxButtons.OK, MessageBoxIcon.Hand);
-                    for (int j = 0; j < 5; j++)
+                    for (int i = 0; i < 5; i++)
                     {
-                        programs.MenuCard_Add("献立" + (j + 1).ToString());
+                        programs.MenuCard_Add("献立" + (i + 1).ToString());
                     }
                 }
             }
             else
             {
-                for (int k = 0; k < 5; k++)
+                for (int i = 0; i < 5; i++)
                 {
-                    programs.MenuCard_Add("献立" + (k + 1).ToString());
+                    programs.MenuCard_Add("献立" + (i + 1).ToString());
                 }
             }
             programs.StatusUpdate();
@@ -306,11 +306,11 @@ namespace APPRON70
             registryKey.SetValue("main_y", Location.Y);
             registryKey.SetValue("main_w", Width);
             registryKey.SetValue("main_h", Height);
-            string text = (string)registryKey.GetValue("AppDir", "c:\\Program Files (x86)\\Appron70\\");
+            string appDir = (string)registryKey.GetValue("AppDir", "c:\\Program Files (x86)\\Appron70\\");
             registryKey.Close();
             ProcessStartInfo processStartInfo = new ProcessStartInfo();
             processStartInfo.FileName = "appron";
-            processStartInfo.WorkingDirectory = text;
+            processStartInfo.WorkingDirectory = appDir;
             Process.Start(processStartInfo);
         }
 
@@ -335,12 +335,12 @@ namespace APPRON70
             thread.Start();
             ActiveControl = tabControl_Main; // (Mono: see ToolStripMenuItem_CloseFile_Click)
             Parameters.tabC.TabPages.Clear();
-            bool flag = programs.OpenFilebyName(openFileDialog_Main.FileName);
+            bool opened = programs.OpenFilebyName(openFileDialog_Main.FileName);
             Parameters.running = false;
             thread.Join();
             thread = null;
             Cursor.Current = Cursors.Default;
-            if (flag)
+            if (opened)
             {
                 Text = "APPRON Ver.7.0 -- " + openFileDialog_Main.FileName;
             }
@@ -462,34 +462,34 @@ namespace APPRON70
             Programs programs = new Programs();
             DataGridView dataGridView = (DataGridView)Parameters.tabC.SelectedTab.Controls[0];
             // One flag per grid row. Several selected cells in the same row mark it only once.
-            bool[] array = new bool[dataGridView.Rows.Count];
-            for (int i = 0; i < array.Length; i++)
+            bool[] selectedRows = new bool[dataGridView.Rows.Count];
+            for (int i = 0; i < selectedRows.Length; i++)
             {
-                array[i] = false;
+                selectedRows[i] = false;
             }
-            for (int j = 0; j < dataGridView.SelectedCells.Count; j++)
+            for (int i = 0; i < dataGridView.SelectedCells.Count; i++)
             {
-                array[dataGridView.SelectedCells[j].RowIndex] = true;
+                selectedRows[dataGridView.SelectedCells[i].RowIndex] = true;
             }
-            string text = "";
+            string names = "";
             // Index 0 (totals) and the last index (new-entry row) are skipped in both the listing
             // and the removal.
-            for (int k = 1; k < array.Length - 1; k++)
+            for (int i = 1; i < selectedRows.Length - 1; i++)
             {
-                if (array[k])
+                if (selectedRows[i])
                 {
-                    text = text + (dataGridView[1, k].Value ?? "(空行)") + "\n";
+                    names = names + (dataGridView[1, i].Value ?? "(空行)") + "\n";
                 }
             }
-            if (MsgBox.Show(this, text + "これらの食材を削除します。", "一括削除", MessageBoxButtons.OKCancel, MessageBoxIcon.Asterisk) == DialogResult.OK)
+            if (MsgBox.Show(this, names + "これらの食材を削除します。", "一括削除", MessageBoxButtons.OKCancel, MessageBoxIcon.Asterisk) == DialogResult.OK)
             {
                 // Rows are removed from the bottom up so earlier indices stay valid. With rows 2
                 // and 4 marked, removing 4 first leaves row 2 where it was.
-                for (int l = array.Length - 2; l > 0; l--)
+                for (int i = selectedRows.Length - 2; i > 0; i--)
                 {
-                    if (array[l])
+                    if (selectedRows[i])
                     {
-                        dataGridView.Rows.RemoveAt(l);
+                        dataGridView.Rows.RemoveAt(i);
                     }
                 }
             }
@@ -534,7 +534,7 @@ namespace APPRON70
                 }
                 else
                 {
-                    double num;
+                    double weight;
                     string[] separator = new string[]
                     {
                     "\r\n"
@@ -542,49 +542,49 @@ namespace APPRON70
                     string text = Clipboard.GetText();
                     // A spreadsheet's copy ends its last line with a line break, which starts no
                     // further line.
-                    string[] array = (text.EndsWith("\r\n") ? text.Remove(text.Length - 2) : text).Split(separator, StringSplitOptions.None);
+                    string[] lines = (text.EndsWith("\r\n") ? text.Remove(text.Length - 2) : text).Split(separator, StringSplitOptions.None);
                     // Text with no line break, a single line, is ignored without any message.
-                    if (array.Length >= 2)
+                    if (lines.Length >= 2)
                     {
-                        string[] array2 = array[0].Split('\t');
-                        if (array2[0] != "食品番号")
+                        string[] cells = lines[0].Split('\t');
+                        if (cells[0] != "食品番号")
                         {
                             MsgBox.Show(this, "｢食品番号｣が含まれていません。", "貼り付け", MessageBoxButtons.OK, MessageBoxIcon.Hand);
                         }
                         else
                         {
-                            for (int i = 1; i < array.Length; i++)
+                            for (int i = 1; i < lines.Length; i++)
                             {
                                 // The weight is reset for every line and defaults to 100 when
                                 // column 2 is missing or not a number.
-                                num = 100.0;
-                                array2 = array[i].Split('\t');
-                                if (array2.Length > 2 && !double.TryParse(array2[2], out num))
+                                weight = 100.0;
+                                cells = lines[i].Split('\t');
+                                if (cells.Length > 2 && !double.TryParse(cells[2], out weight))
                                 {
-                                    num = 100.0;
+                                    weight = 100.0;
                                 }
                                 // A line with an empty food number inserts a blank row.
-                                if (array2[0] == "")
+                                if (cells[0] == "")
                                 {
                                     dataGridView.Rows.Insert(dataGridView.CurrentCell.RowIndex, new object[0]);
                                 }
                                 else
                                 {
-                                    int num2 = programs.IDToNum(array2[0]);
+                                    int foodNum = programs.IDToNum(cells[0]);
                                     // An unknown food number stops the paste, but rows inserted
                                     // from earlier lines stay in the grid.
-                                    if (num2 == -1)
+                                    if (foodNum == -1)
                                     {
                                         MsgBox.Show(this, "正しい｢食品番号｣が含まれていません。", "貼り付け", MessageBoxButtons.OK, MessageBoxIcon.Hand);
                                         return;
                                     }
-                                    foodProperty = programs.GetOneFood(num2);
+                                    foodProperty = programs.GetOneFood(foodNum);
                                     // Inserting at the current row pushes the current cell's row
                                     // down by one, so the new row is at RowIndex - 1. Each pasted
                                     // line therefore lands above the current cell, keeping the
                                     // clipboard order.
                                     dataGridView.Rows.Insert(dataGridView.CurrentCell.RowIndex, new object[0]);
-                                    programs.SetRow(dataGridView, dataGridView.CurrentCell.RowIndex - 1, foodProperty, num);
+                                    programs.SetRow(dataGridView, dataGridView.CurrentCell.RowIndex - 1, foodProperty, weight);
                                     programs.SumUpdate(dataGridView);
                                     programs.StatusUpdate();
                                     Parameters.edit_flag = true;

@@ -10,7 +10,7 @@ namespace APPRON70
         private System.Windows.Forms.MenuStrip menuStrip_Result;
         private System.Windows.Forms.ToolStripMenuItem MenuItem_Result_File;
         private System.Windows.Forms.ToolStripMenuItem MenuItem_Result_Print;
-        private System.Windows.Forms.ToolStripMenuItem MenuItem_Reslt_File_Excel;
+        private System.Windows.Forms.ToolStripMenuItem MenuItem_Result_File_Excel;
         private System.Windows.Forms.ToolStripMenuItem MenuItem_Result_File_CSV;
         private System.Windows.Forms.ToolStripMenuItem MenuItem_Result_File_QR;
         private System.Windows.Forms.ToolStripSeparator toolStripSeparator1;
@@ -47,7 +47,7 @@ namespace APPRON70
             System.ComponentModel.ComponentResourceManager resources = new System.ComponentModel.ComponentResourceManager(typeof(Form_Result));
             this.menuStrip_Result = new System.Windows.Forms.MenuStrip();
             this.MenuItem_Result_File = new System.Windows.Forms.ToolStripMenuItem();
-            this.MenuItem_Reslt_File_Excel = new System.Windows.Forms.ToolStripMenuItem();
+            this.MenuItem_Result_File_Excel = new System.Windows.Forms.ToolStripMenuItem();
             this.MenuItem_Result_File_CSV = new System.Windows.Forms.ToolStripMenuItem();
             this.MenuItem_Result_File_QR = new System.Windows.Forms.ToolStripMenuItem();
             this.toolStripSeparator1 = new System.Windows.Forms.ToolStripSeparator();
@@ -80,7 +80,7 @@ namespace APPRON70
             // MenuItem_Result_File
             // 
             this.MenuItem_Result_File.DropDownItems.AddRange(new System.Windows.Forms.ToolStripItem[] {
-            this.MenuItem_Reslt_File_Excel,
+            this.MenuItem_Result_File_Excel,
             this.MenuItem_Result_File_CSV,
             this.MenuItem_Result_File_QR,
             this.toolStripSeparator1,
@@ -89,12 +89,12 @@ namespace APPRON70
             this.MenuItem_Result_File.Size = new System.Drawing.Size(67, 20);
             this.MenuItem_Result_File.Text = "ファイル(&F)";
             // 
-            // MenuItem_Reslt_File_Excel
+            // MenuItem_Result_File_Excel
             // 
-            this.MenuItem_Reslt_File_Excel.Name = "MenuItem_Reslt_File_Excel";
-            this.MenuItem_Reslt_File_Excel.Size = new System.Drawing.Size(173, 22);
-            this.MenuItem_Reslt_File_Excel.Text = "Excelファイル作成(&E)";
-            this.MenuItem_Reslt_File_Excel.Click += new System.EventHandler(this.MenuItem_Reslt_File_Excel_Click);
+            this.MenuItem_Result_File_Excel.Name = "MenuItem_Result_File_Excel";
+            this.MenuItem_Result_File_Excel.Size = new System.Drawing.Size(173, 22);
+            this.MenuItem_Result_File_Excel.Text = "Excelファイル作成(&E)";
+            this.MenuItem_Result_File_Excel.Click += new System.EventHandler(this.MenuItem_Result_File_Excel_Click);
             // 
             // MenuItem_Result_File_CSV
             // 

@@ -300,15 +300,15 @@ namespace APPRON70
             handler_flag = false;
             // The arrays leave out the grand-total row and the group-name column, so [j, k] maps
             // to grid cell [k + 1, j + 1] and to dish column k + 2.
-            double[,]tani = new double[dgvg.RowCount-1, dgvg.ColumnCount-1];
-            // flg starts true and is cleared by any non-null value, so a group and nutrient pair
-            // that no dish supplies shows as blank rather than 0.
-            bool[,]flg = new bool[dgvg.RowCount-1, dgvg.ColumnCount-1];
+            double[,]groupSums = new double[dgvg.RowCount-1, dgvg.ColumnCount-1];
+            // noValue starts true and is cleared by any non-null value, so a group and nutrient
+            // pair that no dish supplies shows as blank rather than 0.
+            bool[,]noValue = new bool[dgvg.RowCount-1, dgvg.ColumnCount-1];
             for (int j= 0; j < dgvg.RowCount-1; j++)
             {
                 for (int k = 0; k < dgvg.ColumnCount - 1; k++)
                 {
-                    flg[j, k] = true;
+                    noValue[j, k] = true;
                 }
             }
             for (int i=0;i< Parameters.tabC.TabCount; i++)
@@ -332,8 +332,8 @@ namespace APPRON70
                                     // characters are read as the group number, 1-based, so group
                                     // "01" lands in row 0 of the arrays; an ID shorter than two
                                     // characters or not numeric there throws here.
-                                    flg[int.Parse(dgvh[0, j].Value.ToString().Substring(0, 2)) - 1, k - 2] = false;
-                                    tani[int.Parse(dgvh[0, j].Value.ToString().Substring(0, 2)) - 1, k - 2]
+                                    noValue[int.Parse(dgvh[0, j].Value.ToString().Substring(0, 2)) - 1, k - 2] = false;
+                                    groupSums[int.Parse(dgvh[0, j].Value.ToString().Substring(0, 2)) - 1, k - 2]
                                         += double.Parse(dgvh[k, j].Value.ToString());
                                 }
                             }
@@ -347,14 +347,14 @@ namespace APPRON70
                 {
                     // The nutrient behind group column k + 1 is CComp[k + 2], because the group
                     // grid lacks the check-box column that the general grid has.
-                    dgvg[k + 1, j + 1].Value = (flg[j, k]) ? null : tani[j, k].ToString(Parameters.val_fmt[Parameters.CComp[k+2].Float]);
+                    dgvg[k + 1, j + 1].Value = (noValue[j, k]) ? null : groupSums[j, k].ToString(Parameters.val_fmt[Parameters.CComp[k+2].Float]);
                 }
             }
             Group_Sum();
             handler_flag=true;
         }
 
-        private void MenuItem_Reslt_File_Excel_Click(object sender, EventArgs e)
+        private void MenuItem_Result_File_Excel_Click(object sender, EventArgs e)
         {
             string title = Parameters.frm_Main.Text;
             string fname;
@@ -412,7 +412,7 @@ namespace APPRON70
                 int ridx = 1;//Excelファイル側の行インデックス
                 int cidx;//Excelファイル側の列インデックス
                 int ystartridx;
-                List<int> bouncer = new List<int>();
+                List<int> subtotalRows = new List<int>();
                 if (tabcon.SelectedIndex == 0)
                 {
                     for (int i = 0; i < Parameters.tabC.TabCount; i++)
@@ -517,7 +517,7 @@ namespace APPRON70
                             }
                             // The row of each subtotal is recorded, so the grand total can add
                             // them with relative references.
-                            bouncer.Add(ridx);
+                            subtotalRows.Add(ridx);
                             xlSheet.Range[xlSheet.Cells[ystartridx, 1], xlSheet.Cells[ystartridx, cidx - 1]].Interior.Color = Color.PaleGoldenrod;
                             xlSheet.Range[xlSheet.Cells[ridx, 1], xlSheet.Cells[ridx, cidx - 1]].Interior.Color = Color.Linen;
                             ridx++;
@@ -529,7 +529,7 @@ namespace APPRON70
                     // at rows 8 and 20 and the total at row 22, this builds "=R[-14]C+R[-2]C".
                     // With no dish selected the formula is just "=" and is written only where the
                     // general total is non-null.
-                    for (int i = 0; i < bouncer.Count; i++) sumsent += "R[-" + (ridx - bouncer[i]).ToString() + "]C+";
+                    for (int i = 0; i < subtotalRows.Count; i++) sumsent += "R[-" + (ridx - subtotalRows[i]).ToString() + "]C+";
                     sumsent = sumsent.TrimEnd('+');
                     // The grand total starts in column 2 because the general grid has no ID
                     // column; its column 1 (the dish name) takes the label.
@@ -654,13 +654,13 @@ namespace APPRON70
 
                             }
                         }
-                        bouncer.Add(ridx);
+                        subtotalRows.Add(ridx);
                         xlSheet.Range[xlSheet.Cells[ystartridx, 1], xlSheet.Cells[ystartridx, cidx - 1]].Interior.Color = Color.PaleGoldenrod;
                         xlSheet.Range[xlSheet.Cells[ridx, 1], xlSheet.Cells[ridx, cidx - 1]].Interior.Color = Color.Linen;
                         ridx++;
                     }
                     sent = "=";
-                    for (int i = 0; i < bouncer.Count; i++) sent += "R[-" + (ridx - bouncer[i]).ToString() + "]C+";
+                    for (int i = 0; i < subtotalRows.Count; i++) sent += "R[-" + (ridx - subtotalRows[i]).ToString() + "]C+";
                     sent = sent.TrimEnd('+');
 
                     cidx = 2;

@@ -81,8 +81,7 @@ namespace APPRON70
             }
             else
             {
-                System.Drawing.Point point2 = System.Windows.Forms.Cursor.Position;
-                Parameters.context.Show(point2);
+                Parameters.context.Show(System.Windows.Forms.Cursor.Position);
             }
         }
 
@@ -157,8 +156,8 @@ namespace APPRON70
                         dgrid.CancelEdit();
                         return;
                     }
-                    double num;
-                    if (!double.TryParse(e.FormattedValue.ToString(), out num))
+                    double weight;
+                    if (!double.TryParse(e.FormattedValue.ToString(), out weight))
                     {
                         dgrid.CancelEdit();
                         return;
@@ -431,15 +430,15 @@ namespace APPRON70
                             {
                                 if (splits[2 * j + 2].Trim() != "")
                                 {
-                                    int num = IDToNum(splits[2 * j + 2].Trim());
-                                    if (num == -1)
+                                    int foodNum = IDToNum(splits[2 * j + 2].Trim());
+                                    if (foodNum == -1)
                                     {
                                         MsgBox.Show(Parameters.frm_Main, "食品番号: " + splits[2 * j + 2].Trim() + " は存在しません。", "献立の読み込み", MessageBoxButtons.OK, MessageBoxIcon.Warning);
                                         // An unknown ID is skipped after a warning, so the loaded
                                         // menu has fewer rows than the file lists.
                                         continue;
                                     }
-                                    OneFood = GetOneFood(num);
+                                    OneFood = GetOneFood(foodNum);
                                     SetOneFood(OneFood, double.Parse(splits[2 * j + 3]));
                                 }
                                 else

@@ -125,7 +125,7 @@ public class ResultTests
     {
         Fill(new[] { "01001", "05002" });
         string book = Out("c.xlsx");
-        Results(r => Menu(r, "MenuItem_Reslt_File_Excel"), AnswerFile(book), Answer(DialogResult.OK));
+        Results(r => Menu(r, "MenuItem_Result_File_Excel"), AnswerFile(book), Answer(DialogResult.OK));
         // The sheet is saved before Form_Result releases Excel's COM objects, which Mono refuses.
         string[] lines = File.ReadAllLines(book);
         Assert.Equal("献立1|||\n食品番号|食品名|重量|熱量\n||g|kJ\n'01001|こめ　生|100.0|=RC[-1]*59/100.0\n'05002|アーモンド　乾|100.0|=RC[-1]*975/100.0\n"
