@@ -1022,7 +1022,7 @@ namespace APPRON70
 
 
                 float lsmargin = pdoc.DefaultPageSettings.Margins.Left;//印刷可能領域の左端位置
-                float rsmargin = pdoc.DefaultPageSettings.Margins.Top;//印刷可能領域の上端位置
+                float tsmargin = pdoc.DefaultPageSettings.Margins.Top;//印刷可能領域の上端位置
                 DataGridView dgvsize = (DataGridView)Parameters.tabC.SelectedTab.Controls[0];
                 float[] wsizes = new float[dgvsize.ColumnCount];
                 // Each column width is the widest visible one across all dish tabs, so every
@@ -1038,28 +1038,28 @@ namespace APPRON70
                         }
                     }
                 }
-                float wheigth = 0;
+                float totalwidth = 0;
                 for (int i = 0; i < dgvsize.ColumnCount; i++)
                 {
-                    wheigth += wsizes[i];
+                    totalwidth += wsizes[i];
                 }
                 // The scale fits the summed column widths to the printable width, and the font
                 // scales with it. With a 9-point font, a printable width of 700 and a total width
                 // of 1000, the ratio is 0.7 and the font is 6.3 points; fonts above 12 points are
                 // capped, and the ratio is cut to match.
-                float ratio = pwidth / wheigth;
-                float fsize = (float)(dgvsize.Font.Size) * ratio;
+                float ratio = pwidth / totalwidth;
+                float fsize = dgvsize.Font.Size * ratio;
                 if (fsize > 12)
                 {
                     fsize = 12;
-                    ratio = 12 / (float)(dgvsize.Font.Size);
+                    ratio = 12 / dgvsize.Font.Size;
                 }
                 Font rgFont = new Font("Yu Gothic UI", fsize);
                 Font hdFont = new Font("Yu Gothic UI", fsize * 1.3f);
                 float lineheight = 1.5f;
 
                 float xpoint = lsmargin;
-                float ypoint = rsmargin;
+                float ypoint = tsmargin;
                 string[] args;
 
                 DataGridView dgv_c = (DataGridView)tabcon.TabPages[0].Controls[0];
@@ -1072,7 +1072,7 @@ namespace APPRON70
                     switch (collectors[colIndex][0])
                     {
                         case 'L':
-                            e.Graphics.DrawLine(Pens.Black, lsmargin, ypoint, wheigth * ratio + lsmargin, ypoint);
+                            e.Graphics.DrawLine(Pens.Black, lsmargin, ypoint, totalwidth * ratio + lsmargin, ypoint);
                             ypoint += lineheight;
                             break;
                         case 'M':

@@ -502,10 +502,10 @@ namespace APPRON70
         {
             // The CBT hook is installed on this thread just before the box opens, so the hook sees
             // the message box window being activated.
-            IntPtr handle = WinAPI.GetWindowLong(m_ownerWindow.Handle, WinAPI.GWLP_HINSTANCE);
+            IntPtr hInstance = WinAPI.GetWindowLong(m_ownerWindow.Handle, WinAPI.GWLP_HINSTANCE);
             IntPtr threadId = WinAPI.GetCurrentThreadId();
             m_hookProc = HookProc;
-            m_hHook = WinAPI.SetWindowsHookEx(WinAPI.HHOOK.WH_CBT, m_hookProc, handle, threadId);//メッセージフック
+            m_hHook = WinAPI.SetWindowsHookEx(WinAPI.HHOOK.WH_CBT, m_hookProc, hInstance, threadId);//メッセージフック
             DialogResult result = MessageBox.Show(m_ownerWindow, messageBoxText, caption, button, icon);
             GC.KeepAlive(m_hookProc);
             return result;
@@ -516,14 +516,14 @@ namespace APPRON70
             if (nCode == (int)WinAPI.CBTCODE.HCBT_ACTIVATE)
             {
                 //親ウィンドウの位置を取得
-                WinAPI.RECT r1 = new WinAPI.RECT(0, 0, 0, 0);
-                WinAPI.RECT r2 = new WinAPI.RECT(0, 0, 0, 0);
-                WinAPI.GetWindowRect(m_ownerWindow.Handle, out r1);
-                WinAPI.GetWindowRect(wParam, out r2);
+                WinAPI.RECT ownerRect = new WinAPI.RECT(0, 0, 0, 0);
+                WinAPI.RECT boxRect = new WinAPI.RECT(0, 0, 0, 0);
+                WinAPI.GetWindowRect(m_ownerWindow.Handle, out ownerRect);
+                WinAPI.GetWindowRect(wParam, out boxRect);
                 // This centres the box on the owner window. For example, an owner spanning 0 to
                 // 800 and a box 300 wide gives x = 250.
-                int x = r1.Left + ((r1.Right - r1.Left) / 2) - ((r2.Right - r2.Left) / 2);
-                int y = r1.Top + ((r1.Bottom - r1.Top) / 2) - ((r2.Bottom - r2.Top) / 2);
+                int x = ownerRect.Left + ((ownerRect.Right - ownerRect.Left) / 2) - ((boxRect.Right - boxRect.Left) / 2);
+                int y = ownerRect.Top + ((ownerRect.Bottom - ownerRect.Top) / 2) - ((boxRect.Bottom - boxRect.Top) / 2);
                 WinAPI.SetWindowPos(wParam, IntPtr.Zero, x, y, 0, 0, WinAPI.SWP_NOSIZE | WinAPI.SWP_NOZORDER | WinAPI.SWP_NOACTIVATE);
                 IntPtr result = WinAPI.CallNextHookEx(m_hHook, nCode, wParam, lParam);
                 // The hook is removed after the first activation, so only the message box is
