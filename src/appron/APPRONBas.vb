@@ -29,7 +29,7 @@ Module appronbas
     Public m_ChildFormNumber As Integer = 0
     Public tmp_dflag As String
     Structure FoodProperty
-        <VBFixedString(CARD_NO)> Dim ID As String
+        <VBFixedString(5)> Dim ID As String
         <VBFixedString(43)> Dim Name As String
         <VBFixedArray(169)> Dim Comp() As Double
     End Structure
@@ -75,26 +75,26 @@ Errhandle:
         MsgBox("食品成分値を読み込めませんでした。", MsgBoxStyle.Exclamation, "APPRON Ver.6.0")
     End Sub
     Function IDtoNum(ByVal ID As String) As Long
-        Dim tmp1 As Long = -1
-        Dim tmp2 As Integer = -1
-        Dim tmp3 As Integer = TOTAL_FOOD_NUM + 1
+        Dim found As Long = -1
+        Dim low As Integer = -1
+        Dim high As Integer = TOTAL_FOOD_NUM + 1
 
         ' This is a binary search with exclusive bounds over FoodID(0) to FoodID(TOTAL_FOOD_NUM).
         ' The table must be sorted by trimmed ID in case-insensitive text order. ID itself is not
         ' trimmed.
-        Do While ((tmp1 = -1) And (tmp2 + 1) <> tmp3)
-            Dim tmp As Integer = (tmp2 + tmp3) \ 2
-            Select Case StrComp(Trim(FoodID(tmp).ID), ID, CompareMethod.Text)
+        Do While ((found = -1) And (low + 1) <> high)
+            Dim middle As Integer = (low + high) \ 2
+            Select Case StrComp(Trim(FoodID(middle).ID), ID, CompareMethod.Text)
                 Case 0
-                    tmp1 = tmp
+                    found = middle
                 Case 1
-                    tmp3 = tmp
+                    high = middle
                 Case -1
-                    tmp2 = tmp
+                    low = middle
             End Select
         Loop
 
-        If tmp1 = -1 Then
+        If found = -1 Then
             IDtoNum = -1
             ' Only the first 43 IDTranslator entries are checked, in order, and the first match
             ' wins.
@@ -108,7 +108,7 @@ Errhandle:
                 Next
             End If
         Else
-            IDtoNum = FoodID(tmp1).Num
+            IDtoNum = FoodID(found).Num
         End If
 
     End Function
@@ -119,50 +119,50 @@ Errhandle:
     ''' is past group 0's range of 1 to 159 and gives FoodNames(1)(40).
     ''' </summary>
     Function NumtoName(ByVal Num As Integer) As String
-        Dim tmp1 As Integer = 1
-        Dim tmp2 As Integer
-        For tmp2 = 0 To GROUP_NUM
-            If (tmp1 + EACH_GROUP_NUM(tmp2)) >= Num Then
+        Dim groupStart As Integer = 1
+        Dim group As Integer
+        For group = 0 To GROUP_NUM
+            If (groupStart + EACH_GROUP_NUM(group)) >= Num Then
                 Exit For
             End If
-            tmp1 = tmp1 + EACH_GROUP_NUM(tmp2) + 1
+            groupStart = groupStart + EACH_GROUP_NUM(group) + 1
         Next
-        NumtoName = FoodNames(tmp2)(Num - tmp1)
+        NumtoName = FoodNames(group)(Num - groupStart)
     End Function
 
     Function NictoNum(ByVal Nic As String) As Long
-        Dim tmp1 As Long = -1
-        Dim tmp2 As Integer = -1
-        Dim tmp3 As Integer = TOTAL_NICNAME_NUM + 1
+        Dim found As Long = -1
+        Dim low As Integer = -1
+        Dim high As Integer = TOTAL_NICNAME_NUM + 1
 
         ' This is the same search over FoodNicname, which must be sorted by NicName. CInt rounds
         ' the midpoint to even, which still lands strictly between the bounds.
-        Do While ((tmp1 = -1) And (tmp2 + 1) <> tmp3)
-            Dim tmp As Integer = CInt((tmp2 + tmp3) / 2)
-            Select Case StrComp(FoodNicname(tmp).NicName, Nic, CompareMethod.Text)
+        Do While ((found = -1) And (low + 1) <> high)
+            Dim middle As Integer = CInt((low + high) / 2)
+            Select Case StrComp(FoodNicname(middle).NicName, Nic, CompareMethod.Text)
                 Case 0
-                    tmp1 = tmp
+                    found = middle
                 Case 1
-                    tmp3 = tmp
+                    high = middle
                 Case -1
-                    tmp2 = tmp
+                    low = middle
             End Select
         Loop
-        If tmp1 = -1 Then
+        If found = -1 Then
             NictoNum = -1
         Else
             ' A name shared by several foods is resolved by the user in posfoodlistfrm, which sets
             ' SelectedNicNamePos. The values -1 and -9 are returned unchanged in place of a food
             ' number.
-            If FoodNicname(tmp1).NicNum = 1 Then
-                NictoNum = FoodNicname(tmp1).FoodNum(0)
+            If FoodNicname(found).NicNum = 1 Then
+                NictoNum = FoodNicname(found).FoodNum(0)
             Else
                 With posfoodlistfrm.FoodListBox
 
                     .Items.Clear()
                     .BeginUpdate()
-                    For i = 0 To FoodNicname(tmp1).NicNum - 1
-                        .Items.Add(NumtoName(FoodNicname(tmp1).FoodNum(i)))
+                    For i = 0 To FoodNicname(found).NicNum - 1
+                        .Items.Add(NumtoName(FoodNicname(found).FoodNum(i)))
                     Next
                     .EndUpdate()
                 End With
@@ -170,7 +170,7 @@ Errhandle:
                 If (SelectedNicNamePos = -1) Or (SelectedNicNamePos = -9) Then
                     NictoNum = SelectedNicNamePos
                 Else
-                    NictoNum = FoodNicname(tmp1).FoodNum(SelectedNicNamePos)
+                    NictoNum = FoodNicname(found).FoodNum(SelectedNicNamePos)
                 End If
             End If
         End If
@@ -180,28 +180,28 @@ Errhandle:
         Dim dataGrid As New DataGridView
         Dim fTab As New TabControl
         Dim frm As New menufrm
-        Dim kense As Boolean
+        Dim unused As Boolean
         Dim i As Integer
-        Dim rowcount As Integer
-        Dim val As String
-        Dim sval As String
+        Dim sheetcount As Integer
+        Dim code As String
+        Dim weight As String
 
         On Error GoTo Errhandle
         ' The active window counts as unused when every sheet's total weight cell (2, 0) is blank.
         ' It is then closed before the file opens in a new window.
-        kense = True
+        unused = True
         If m_ChildFormNumber <> 0 Then
             frm = mainfrm.ActiveMdiChild
             GetTabGrid(frm, fTab, dataGrid)
-            For rowcount = 0 To fTab.TabCount - 1
-                dataGrid = fTab.TabPages(rowcount).Controls(0)
+            For i = 0 To fTab.TabCount - 1
+                dataGrid = fTab.TabPages(i).Controls(0)
                 If dataGrid(2, 0).Value <> "" Then
-                    kense = False
+                    unused = False
                     Exit For
                 End If
             Next
         End If
-        If kense And (m_ChildFormNumber <> 0) Then
+        If unused And (m_ChildFormNumber <> 0) Then
             frm.Close()
             mainfrm.Update()
         End If
@@ -220,7 +220,7 @@ Errhandle:
         ' the reader must agree on it.
         Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(FileName, System.Text.Encoding.Default)
             Dim j As Integer
-            Dim dum As Integer
+            Dim entrycount As Integer
 
             MyReader.TextFieldType = FileIO.FieldType.Delimited
             MyReader.SetDelimiters(",")
@@ -231,32 +231,32 @@ Errhandle:
             If StrComp(currentRow(0), "APPRONV60", CompareMethod.Text) = 0 Then
                 OldIDused = False
                 tmp_dflag = currentRow(1)
-                rowcount = CInt(currentRow(2))
-                For i = 0 To rowcount - 1
+                sheetcount = CInt(currentRow(2))
+                For i = 0 To sheetcount - 1
                     fTab.TabPages.Add("loading...")
                 Next
 
-                For i = 0 To rowcount - 1
+                For i = 0 To sheetcount - 1
                     currentRow = MyReader.ReadFields
                     fTab.TabPages(i).Text = currentRow(0)
-                    dum = CInt(currentRow(1))
+                    entrycount = CInt(currentRow(1))
                     fTab.SelectedTab = fTab.TabPages(i)
                     dataGrid = fTab.TabPages(i).Controls(0)
                     frm.ActiveControl = dataGrid
-                    For j = 0 To dum - 1
+                    For j = 0 To entrycount - 1
                         ' Entries are code and weight pairs, with entry j in fields j*2+2 and
                         ' j*2+3 (fields 4 and 5 for j = 1). An empty code keeps a blank row in
                         ' place.
-                        val = currentRow(j * 2 + 2)
-                        If val <> "" Then
-                            sval = currentRow(j * 2 + 3)
+                        code = currentRow(j * 2 + 2)
+                        If code <> "" Then
+                            weight = currentRow(j * 2 + 3)
                             ' Writing the code into the last row is expected to grow the grid by
                             ' one row. That is why the weight for the same entry is then written
                             ' at RowCount - 2.
                             dataGrid.CurrentCell = dataGrid(0, dataGrid.RowCount - 1)
-                            dataGrid.CurrentCell.Value = val
+                            dataGrid.CurrentCell.Value = code
                             dataGrid.CurrentCell = dataGrid(2, dataGrid.RowCount - 2)
-                            dataGrid.CurrentCell.Value = sval
+                            dataGrid.CurrentCell.Value = weight
                         Else
                             dataGrid.RowCount += 1
                         End If
@@ -272,27 +272,27 @@ Errhandle:
                 OldIDused = True
                 ' Older files carry no column flags, so a fixed set is used.
                 tmp_dflag = "11101001010000000001011100100000000000010000001110001011000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000"
-                rowcount = CInt(currentRow(2))
-                For i = 0 To rowcount - 1
+                sheetcount = CInt(currentRow(2))
+                For i = 0 To sheetcount - 1
                     fTab.TabPages.Add("loading...")
                 Next
-                For i = 0 To rowcount - 1
+                For i = 0 To sheetcount - 1
                     currentRow = MyReader.ReadFields
                     fTab.TabPages(i).Text = currentRow(0)
-                    dum = CInt(currentRow(1))
+                    entrycount = CInt(currentRow(1))
                     fTab.SelectedTab = fTab.TabPages(i)
                     dataGrid = fTab.TabPages(i).Controls(0)
                     frm.ActiveControl = dataGrid
-                    For j = 0 To dum - 1
-                        val = currentRow(j * 2 + 2)
-                        If val <> "" Then
-                            sval = currentRow(j * 2 + 3)
+                    For j = 0 To entrycount - 1
+                        code = currentRow(j * 2 + 2)
+                        If code <> "" Then
+                            weight = currentRow(j * 2 + 3)
                             ' As in the V6.0 branch, after the code is written the entry sits at
                             ' RowCount - 2, so the grid is expected to have grown by one row.
                             dataGrid.CurrentCell = dataGrid(0, dataGrid.RowCount - 1)
-                            dataGrid.CurrentCell.Value = val
+                            dataGrid.CurrentCell.Value = code
                             dataGrid.CurrentCell = dataGrid(2, dataGrid.RowCount - 2)
-                            dataGrid.CurrentCell.Value = sval
+                            dataGrid.CurrentCell.Value = weight
                         Else
                             dataGrid.RowCount += 1
                         End If
@@ -315,7 +315,7 @@ Errhandle:
         Dim i As Integer
         Dim j As Integer
         Dim val As String
-        Dim fDateFlag As String
+        Dim dispFlag As String
 
         On Error GoTo Errhandle
         Dim frm As Form = mainfrm.ActiveMdiChild
@@ -323,13 +323,13 @@ Errhandle:
 
         ' Mid is 1-based, so component index Tag sets character Tag + 1. Only the selected sheet's
         ' columns are read, and one flag string serves every sheet in the file.
-        fDateFlag = "00000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000"
+        dispFlag = "00000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000"
         For i = 0 To dataGrid.ColumnCount - 1
-            Mid(fDateFlag, CInt(dataGrid.Columns(i).Tag) + 1, 1) = "1"
+            Mid(dispFlag, CInt(dataGrid.Columns(i).Tag) + 1, 1) = "1"
         Next
 
         Dim mstrm As IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(FileName, False, System.Text.Encoding.Default)
-        val = "APPRONV60, " & fDateFlag & ", " & CStr(fTab.TabCount)
+        val = "APPRONV60, " & dispFlag & ", " & CStr(fTab.TabCount)
         mstrm.WriteLine(val)
         val = ""
         For i = 0 To fTab.TabCount - 1

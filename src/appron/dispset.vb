@@ -15,13 +15,13 @@ Public Class dispset
     ''' </summary>
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
 
-        Dim defalt_flags As String
+        Dim default_flags As String
 
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
 
         Dim is_changed As Boolean, cnt As Integer, line As Long
 
-        defalt_flags = "11100000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000"
+        default_flags = "11100000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000"
         ReDim new_flags(ComponentsCheckedListBox.Items.Count - 1)
 
         ' Check whether changed.
@@ -32,7 +32,7 @@ Public Class dispset
                     ' Item cnt sets character cnt+5, counting from 1: item 0 sets the fifth
                     ' character and item 2 the seventh. The first four characters keep their
                     ' initial value, and every item's position must fall inside the string.
-                    Mid(defalt_flags, cnt + 5, 1) = "1"
+                    Mid(default_flags, cnt + 5, 1) = "1"
                     new_flags(cnt) = True
                 Else
                     new_flags(cnt) = False
@@ -46,9 +46,9 @@ Public Class dispset
 
         Dim i As Integer, j As Integer, k As Integer
 
-        Dim rng As DataGridView = New DataGridView()
+        Dim grid As DataGridView = New DataGridView()
         Dim tabs As TabControl = New TabControl()
-        GetTabGrid(mainfrm.ActiveMdiChild, tabs, rng)
+        GetTabGrid(mainfrm.ActiveMdiChild, tabs, grid)
 
         ' k counts the item columns that sit before the current item, so item columns follow list
         ' order after the first three columns. Example: items 0 and 2 are shown and item 1 is
@@ -65,15 +65,15 @@ Public Class dispset
                         'CheckedListBox1の選択肢が初めてチェックされたもの→新DgvColumn挿入（ただしstr_num-1以下の番号は継続して利用しない・挿入しない）
                         For i = 0 To tabs.TabCount - 1
                             ' The first control on each tab page must be its grid.
-                            rng = tabs.TabPages(i).Controls(0)
+                            grid = tabs.TabPages(i).Controls(0)
                             Dim dgvc As New DataGridViewColumn
                             dgvc.Name = CStr(.Items(cnt))
                             ' New columns take their cell from column 3, so each grid needs at
                             ' least four columns; the column's template holds no value.
-                            dgvc.CellTemplate = rng.Columns(3).CellTemplate
+                            dgvc.CellTemplate = grid.Columns(3).CellTemplate
                             dgvc.Tag = cnt + 4
-                            rng.Columns.Insert(k + 3, dgvc)
-                            With rng.Columns(k + 3)
+                            grid.Columns.Insert(k + 3, dgvc)
+                            With grid.Columns(k + 3)
                                 .SortMode = DataGridViewColumnSortMode.NotSortable
                                 .ReadOnly = True
                             End With
@@ -82,9 +82,9 @@ Public Class dispset
                     Else
                         'CheckedListBox1の選択肢のチェックが外された場合、挿入された新バーメニューとその下のコントロールを削除し、アイテム総数を一つ減らす
                         For i = 0 To tabs.TabCount - 1
-                            rng = tabs.TabPages(i).Controls(0)
+                            grid = tabs.TabPages(i).Controls(0)
                             ' Removal is by the item text, which matches the Name given at insert.
-                            rng.Columns.Remove(.Items(cnt))
+                            grid.Columns.Remove(.Items(cnt))
                         Next
                         k = k - 1
                     End If
@@ -96,22 +96,22 @@ Public Class dispset
         ' ID from-to Num.
         For i = 0 To tabs.TabCount - 1
             tabs.SelectedTab = tabs.TabPages(i)
-            rng = tabs.TabPages(i).Controls(0)
-            mainfrm.ActiveMdiChild.ActiveControl = rng
+            grid = tabs.TabPages(i).Controls(0)
+            mainfrm.ActiveMdiChild.ActiveControl = grid
             ' The first and last rows are skipped. Only rows with an ID in column 0 get column 3
             ' rewritten with its number.
-            For j = 1 To rng.RowCount - 2
-                If rng(0, j).Value <> "" Then
-                    line = IDtoNum(rng(0, j).Value)
-                    rng.CurrentCell = rng(3, j)
-                    rng.CurrentCell.Value = line.ToString
+            For j = 1 To grid.RowCount - 2
+                If grid(0, j).Value <> "" Then
+                    line = IDtoNum(grid(0, j).Value)
+                    grid.CurrentCell = grid(3, j)
+                    grid.CurrentCell.Value = line.ToString
                 End If
             Next
-            rng.CurrentCell = rng(1, rng.RowCount - 1)
+            grid.CurrentCell = grid(1, grid.RowCount - 1)
         Next
         tabs.SelectedTab = tabs.TabPages(0)
 
-        tmp_dflag = defalt_flags
+        tmp_dflag = default_flags
 
         Me.Close()
         tabs.Tag = 1
@@ -145,22 +145,22 @@ Public Class dispset
     End Sub
 
     Private Sub SetDefaultButton_Click(sender As Object, e As EventArgs) Handles SetDefaultButton.Click
-        Dim defalt_flags As String
+        Dim default_flags As String
         Dim i As Integer
 
-        defalt_flags = "11100000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000"
+        default_flags = "11100000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000000"
         With ComponentsCheckedListBox
             For i = 0 To .Items.Count - 1
                 If (.CheckedItems.Contains(.Items(i))) Then
-                    Mid(defalt_flags, i + 5, 1) = "1"
+                    Mid(default_flags, i + 5, 1) = "1"
                 End If
             Next
         End With
 
-        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\software\APPRONV60", "dispflag", defalt_flags)
+        My.Computer.Registry.SetValue("HKEY_CURRENT_USER\software\APPRONV60", "dispflag", default_flags)
 
         ' Set here because OK returns early without touching tmp_dflag when no check changed.
-        tmp_dflag = defalt_flags
+        tmp_dflag = default_flags
         OK_Button_Click(sender, e)
 
     End Sub

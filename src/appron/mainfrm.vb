@@ -77,10 +77,9 @@ Public Class mainfrm
         End Using
         '食品名データ読み込み
         ReDim FoodNames(GROUP_NUM)
-        ' Reads the 18 files name1.dat to name18.dat (k=0 gives "name1.dat"). FoodNames therefore
-        ' needs GROUP_NUM of at least 17.
-        For k = 0 To 17
-            FileName = FoodDataDir & "name" & Trim(CStr(k + 1)) & ".dat"
+        ' Reads the 18 files name1.dat to name18.dat (k=0 gives "name1.dat"), one per group.
+        For k = 0 To GROUP_NUM
+            FileName = FoodDataDir & "name" & CStr(k + 1) & ".dat"
             ' Each group is sized from EACH_GROUP_NUM(k). A file with more lines than that bound
             ' allows raises an error and ends the program through ErrEnd.
             ReDim FoodNames(k)(EACH_GROUP_NUM(k))
@@ -189,7 +188,7 @@ ErrEnd:
         ChildForm.MenuTab.Tag = 0
         ChildForm.Show()
         '献立カードを5枚追加
-        For i = 1 To 5
+        For i = 1 To CARD_NO
             ' Each name uses the page count before the add, plus one, in two digits. Starting from
             ' no pages this gives 献立01 to 献立05.
             ChildForm.MenuTab.TabPages.Add("献立" & Format(ChildForm.MenuTab.TabCount + 1, "00"))
@@ -233,7 +232,7 @@ ErrEnd:
         End While
     End Sub
 
-    Private Sub ExitToolsStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExitToolStripMenuItem.Click
+    Private Sub ExitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExitToolStripMenuItem.Click
         Me.Close()
     End Sub
 
@@ -331,13 +330,13 @@ ErrEnd:
                     ' Only fields 0 and 2 of each pasted line are written. Any other fields are
                     ' ignored.
                     If EachCell(0) <> "" Then
-                        keyGrid.CurrentCell.Value = CStr(EachCell(0))
+                        keyGrid.CurrentCell.Value = EachCell(0)
                     End If
                     ' Lines with fewer than three fields set column 0 only.
                     If UBound(EachCell) >= 2 Then
                         If EachCell(2) <> "" Then
                             keyGrid.CurrentCell = keyGrid.Rows(keyGrid.CurrentCell.RowIndex).Cells(2)
-                            keyGrid.CurrentCell.Value = CStr(EachCell(2))
+                            keyGrid.CurrentCell.Value = EachCell(2)
                         End If
                     End If
                     keyGrid.CurrentCell = keyGrid.Rows(keyGrid.CurrentCell.RowIndex + 1).Cells(0)
@@ -363,7 +362,7 @@ ErrEnd:
         LayoutMdi(MdiLayout.Cascade)
     End Sub
 
-    Private Sub TileVerticleToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TileVerticalToolStripMenuItem.Click
+    Private Sub TileVerticalToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TileVerticalToolStripMenuItem.Click
         ' ウィンドウを左右に並べて表示
         LayoutMdi(MdiLayout.TileVertical)
     End Sub
@@ -524,7 +523,7 @@ ErrEnd:
         End If
     End Sub
 
-    Private Sub ToolBarToolStripMenuItem_Click1(sender As Object, e As EventArgs) Handles ToolBarToolStripMenuItem.Click
+    Private Sub ToolBarToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ToolBarToolStripMenuItem.Click
         If ToolBarToolStripMenuItem.CheckState = CheckState.Checked Then
             ToolBarToolStripMenuItem.CheckState = CheckState.Unchecked
             ToolStrip.Visible = False

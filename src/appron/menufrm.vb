@@ -67,23 +67,23 @@ Public Class menufrm
         ' The Disposed handlers are detached first so that disposing the grids does not rerun
         ' UpDate_status while the form is closing.
         For i = 0 To MenuTab.TabCount - 1
-            RemoveHandler (CType(MenuTab.TabPages(i).Controls(0), DataGridView)).Disposed, AddressOf systemEventhandler
+            RemoveHandler MenuTab.TabPages(i).Controls(0).Disposed, AddressOf Grid_Disposed
         Next
 
     End Sub
 
-    Private Sub DataGridViewCellEventHandler(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub Grid_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs)
 
         'Cellに新しい値が入力されたとき発生
 
         Dim id_no As Long
-        Dim tmp As Double
+        Dim wt As Double
 
         Dim fprop As FoodProperty = New FoodProperty
         Dim new_dGrid As DataGridView = MenuTab.SelectedTab.Controls(0)
         ' The handler writes cells itself, so it is detached here to avoid re-entering on its own
         ' edits and is re-attached at the end.
-        RemoveHandler new_dGrid.CellValueChanged, AddressOf DataGridViewCellEventHandler
+        RemoveHandler new_dGrid.CellValueChanged, AddressOf Grid_CellValueChanged
 
         Select Case new_dGrid.CurrentCell.ColumnIndex
             Case 0  '食品番号
@@ -109,16 +109,16 @@ Public Class menufrm
         Else
             ' An empty weight defaults to 100, and a weight that does not parse becomes 0.
             If new_dGrid.Item(2, new_dGrid.CurrentCell.RowIndex).Value = "" Then
-                tmp = 100
+                wt = 100
             Else
                 Try
-                    tmp = CDbl(new_dGrid.Item(2, new_dGrid.CurrentCell.RowIndex).Value)
+                    wt = CDbl(new_dGrid.Item(2, new_dGrid.CurrentCell.RowIndex).Value)
                 Catch ex As Exception
-                    tmp = 0
+                    wt = 0
                 End Try
             End If
             OneFoodGet(id_no, fprop)
-            OneFoodSet(new_dGrid, new_dGrid.CurrentCell.RowIndex, fprop, tmp)
+            OneFoodSet(new_dGrid, new_dGrid.CurrentCell.RowIndex, fprop, wt)
             ReCalc(new_dGrid)
 
             Dim temp_str As String = new_dGrid.Item(1, new_dGrid.CurrentCell.RowIndex).Value
@@ -137,48 +137,48 @@ Public Class menufrm
             ' A Tag of 1 marks the dish as unsaved, which makes FormClosing prompt.
             MenuTab.Tag = 1
         End If
-        AddHandler new_dGrid.CellValueChanged, AddressOf DataGridViewCellEventHandler
+        AddHandler new_dGrid.CellValueChanged, AddressOf Grid_CellValueChanged
         UpDate_status()
     End Sub
 
-    Private Sub DataGridViewCellCancelEventHandler(sender As Object, e As DataGridViewCellCancelEventArgs)
+    Private Sub Grid_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs)
         Dim new_dGrid As DataGridView = MenuTab.SelectedTab.Controls(0)
         ' This keeps the value for restoring on an invalid entry.
         Old_Value = new_dGrid.CurrentCell.Value
     End Sub
 
-    Private Sub DataGridViewRowsRemovedEventHandler(sender As Object, e As DataGridViewRowsRemovedEventArgs)
+    Private Sub Grid_RowsRemoved(sender As Object, e As DataGridViewRowsRemovedEventArgs)
         ' Mono's grid also removes its rows while it is disposed, taken off its card (a window closing,
         ' a card deleted): there is nothing to recount then.
         If CType(sender, DataGridView).Parent Is Nothing Then Exit Sub
         Dim new_dGrid As DataGridView = MenuTab.SelectedTab.Controls(0)
         ' A pending edit is committed before recalculating.
         If new_dGrid.IsCurrentCellInEditMode Then new_dGrid.EndEdit()
-        RemoveHandler new_dGrid.CellValueChanged, AddressOf DataGridViewCellEventHandler
+        RemoveHandler new_dGrid.CellValueChanged, AddressOf Grid_CellValueChanged
         ReCalc(new_dGrid)
-        AddHandler new_dGrid.CellValueChanged, AddressOf DataGridViewCellEventHandler
+        AddHandler new_dGrid.CellValueChanged, AddressOf Grid_CellValueChanged
         UpDate_status()
     End Sub
 
     Private Sub MenuTab_ControlAdded(sender As Object, e As ControlEventArgs) Handles MenuTab.ControlAdded
 
         Dim new_dGrid As New DataGridView
-        Dim fprint(TOTAL_COMP_NUM) As Boolean
+        Dim dispFlag(TOTAL_COMP_NUM) As Boolean
         For i = 0 To TOTAL_COMP_NUM
             ' Character i+1 of tmp_dflag being "1" shows column i. The string needs at least
             ' TOTAL_COMP_NUM+1 characters, or CInt fails on an empty piece.
             If CInt(Mid(tmp_dflag, i + 1, 1)) = 1 Then
-                fprint(i) = True
+                dispFlag(i) = True
             Else
-                fprint(i) = False
+                dispFlag(i) = False
             End If
         Next
-        Add_dGrid(MenuTab, new_dGrid, fprint)
-        AddHandler new_dGrid.CellValueChanged, AddressOf DataGridViewCellEventHandler      'CellValueChangedイベント追加
-        AddHandler new_dGrid.CellBeginEdit, AddressOf DataGridViewCellCancelEventHandler
-        AddHandler new_dGrid.RowsRemoved, AddressOf DataGridViewRowsRemovedEventHandler    '行削除（食品解体）直後に集計処理
-        AddHandler new_dGrid.CellMouseDown, AddressOf DataGridViewCellMouseEventHandler
-        AddHandler new_dGrid.Disposed, AddressOf systemEventhandler
+        Add_dGrid(MenuTab, new_dGrid, dispFlag)
+        AddHandler new_dGrid.CellValueChanged, AddressOf Grid_CellValueChanged      'CellValueChangedイベント追加
+        AddHandler new_dGrid.CellBeginEdit, AddressOf Grid_CellBeginEdit
+        AddHandler new_dGrid.RowsRemoved, AddressOf Grid_RowsRemoved    '行削除（食品解体）直後に集計処理
+        AddHandler new_dGrid.CellMouseDown, AddressOf Grid_CellMouseDown
+        AddHandler new_dGrid.Disposed, AddressOf Grid_Disposed
         Me.ActiveControl = new_dGrid
         Statuslbl01.Text = MenuTab.TabCount
     End Sub
@@ -211,7 +211,7 @@ Public Class menufrm
         Statuslbl03.Text = c_foodnum
     End Sub
     '   メニュー内容が変更されたときの更新処理
-    Private Sub systemEventhandler(sender As Object, e As EventArgs)
+    Private Sub Grid_Disposed(sender As Object, e As EventArgs)
         UpDate_status()
     End Sub
 
@@ -220,7 +220,7 @@ Public Class menufrm
         namechange.ShowDialog()
     End Sub
 
-    Private Sub DataGridViewCellMouseEventHandler(sender As Object, e As DataGridViewCellMouseEventArgs)
+    Private Sub Grid_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs)
         If e.Button = MouseButtons.Right Then
             Dim new_dGrid As DataGridView = MenuTab.SelectedTab.Controls(0)
             ' The calculator opens only for a right-click on the current cell, and only when that

@@ -8,20 +8,19 @@ Public Class posfoodlistfrm
 
         ' Shows at most 15 rows plus one spare row, so 15 items at 15 px give 240 px.
         If LBNUM > 15 Then LBNUM = 15
-        Dim ITEMHEIGTH As Integer = FoodListBox.ItemHeight
-        FoodListBox.Height = (LBNUM + 1) * ITEMHEIGTH
+        FoodListBox.Height = (LBNUM + 1) * FoodListBox.ItemHeight
         Me.ClientSize = FoodListBox.Size
 
-        Dim gitem As DataGridView = New DataGridView()
+        Dim grid As DataGridView = New DataGridView()
         Dim dtabcon As TabControl = New TabControl()
-        GetTabGrid(mainfrm.ActiveMdiChild, dtabcon, gitem)  'DTabcon,gitemに値が入いる
+        GetTabGrid(mainfrm.ActiveMdiChild, dtabcon, grid)  'DTabcon,gridに値が入いる
         Dim Rect As Rectangle
         'セルの左上座標を取得する
-        Rect = gitem.GetCellDisplayRectangle(gitem.CurrentCell.ColumnIndex, _
-            gitem.CurrentCell.RowIndex, False)
+        Rect = grid.GetCellDisplayRectangle(grid.CurrentCell.ColumnIndex, _
+            grid.CurrentCell.RowIndex, False)
 
         'フォームを表示するスクリーン座標を求める
-        Me.Location = gitem.PointToScreen(Rect.Location)
+        Me.Location = grid.PointToScreen(Rect.Location)
         'フォームの位置を調整し，セルの左上に表示されるようにする
         Me.Left += Rect.Width
 

@@ -29,7 +29,7 @@ Public Class resultfrm
         Dim dispgrid As New DataGridView        ' 図表データグリッドビュー
         Dim disptab As New TabControl           ' 図表有りのタブコントロール
         Dim tabcount As Integer                 ' 図表数
-        Dim disptabcount As Integer             ' タブ数
+        Dim dispcolcount As Integer             ' 列数
         Dim comptotal() As Double               ' 成分用総計
         Dim compnullstate() As Boolean          ' 成分「なし」状況
 
@@ -39,12 +39,11 @@ Public Class resultfrm
 
         ' 全図表からタブコントロールオブジェクト取得
         GetTabGrid(mainfrm.ActiveMdiChild, disptab, dispgrid)
-        ' Holds the column count of the reference grid, not a tab count.
-        disptabcount = dispgrid.ColumnCount
+        dispcolcount = dispgrid.ColumnCount
 
         ' 変数配列サイズ確保
-        ReDim comptotal(disptabcount - 3)
-        ReDim compnullstate(disptabcount - 3)
+        ReDim comptotal(dispcolcount - 3)
+        ReDim compnullstate(dispcolcount - 3)
 
         ' 献立ビュー画面クリア
         TotaldGrid.Columns.Clear()
@@ -53,8 +52,8 @@ Public Class resultfrm
         TotaldGrid.RowCount = 1
         ' Column 0 is kept for the per-menu checkbox, so grid column k shows at TotaldGrid column
         ' k + 1.
-        TotaldGrid.ColumnCount = disptabcount + 1
-        For dispcount As Integer = 1 To disptabcount
+        TotaldGrid.ColumnCount = dispcolcount + 1
+        For dispcount As Integer = 1 To dispcolcount
             TotaldGrid.Columns(dispcount).Name = dispgrid.Columns(dispcount - 1).Name
             TotaldGrid.Columns(dispcount).SortMode = DataGridViewColumnSortMode.NotSortable
             TotaldGrid.Columns(dispcount).ReadOnly = True
@@ -72,7 +71,7 @@ Public Class resultfrm
         TotaldGrid.Rows(0).Frozen = True
 
         ' 総計列初期化
-        For dispcount As Integer = 0 To disptabcount - 3
+        For dispcount As Integer = 0 To dispcolcount - 3
             comptotal(dispcount) = 0
             compnullstate(dispcount) = True
         Next
@@ -98,7 +97,7 @@ Public Class resultfrm
             TotaldGrid(2, TotaldGrid.RowCount - 1).Value = disptab.TabPages(tabcount).Text
 
             ' 行データ設定
-            For dispcount As Integer = 0 To disptabcount - 3
+            For dispcount As Integer = 0 To dispcolcount - 3
                 ' Row 0 of each tab grid carries that menu's totals. The menu row shows them
                 ' whether or not the menu is checked.
                 TotaldGrid((dispcount + 3), TotaldGrid.RowCount - 1).Value = dispgrid((dispcount + 2), 0).Value
@@ -112,7 +111,7 @@ Public Class resultfrm
         Next
 
         ' 総計行データ設定
-        For dispcount As Integer = 0 To disptabcount - 3
+        For dispcount As Integer = 0 To dispcolcount - 3
             If compnullstate(dispcount) = False Then
                 ' dispgrid is now the last tab's grid, so its column Tags decide the decimal
                 ' places. Every tab is expected to share the same columns.
@@ -235,7 +234,7 @@ Public Class resultfrm
         ' 一般集計の場合のみ実行
         If dispState = True Then
             ' 18 food groups, indexes 0 to 17, named by the first 18 items of indexfrm.IndexListBox.
-            ReDim PProcg(17)
+            ReDim PProcg(GROUP_NUM)
 
             ' 待機メッセージ表示
             WaitingMsgfrm.TopMost = True
@@ -261,7 +260,7 @@ Public Class resultfrm
             For loops As Integer = 1 To disptabcount
                 TotaldGrid.Rows.RemoveAt(1)
             Next
-            For loops As Integer = 0 To 17
+            For loops As Integer = 0 To GROUP_NUM
                 PProcg(loops) = New Collection
                 ' Group n goes in row n, one below its PProcg index.
                 TotaldGrid.Rows.Add()
@@ -270,7 +269,7 @@ Public Class resultfrm
             ' 食品群列追加
             TotaldGrid.Columns(0).Name = "群番号"
             TotaldGrid.Columns(1).Name = "食品群名"
-            For loops As Integer = 0 To 17
+            For loops As Integer = 0 To GROUP_NUM
                 ' 群番号
                 TotaldGrid(0, loops + 1).Value = CStr(loops + 1)
                 ' 食品群名
@@ -324,7 +323,7 @@ Public Class resultfrm
             ' Builds the print order group by group: heading, rule, column headers, rule, food
             ' rows, rule, subtotal, rule, blank. The grand total follows between rules.
             ' CollectionSet leaves this list alone while in group mode.
-            For groupindex As Integer = 0 To 17
+            For groupindex As Integer = 0 To GROUP_NUM
                 ' 群別見出し設定
                 PProcn.Add("G" + CStr(groupindex) + "-N")
                 PProcn.Add("L")
@@ -389,9 +388,9 @@ Public Class resultfrm
         Dim docheight As Integer
         Dim ppnode As String
         Dim ppntop As Double
-        Dim SEPRATOR_ As Double = 2
+        Dim SEPARATOR As Double = 2
         Dim pprectf As RectangleF
-        Dim FtNum As Integer
+        Dim groupnum As Integer
         Dim leftmrg As Integer
         Dim topmrg As Integer
         Dim dispwidth() As Double
@@ -511,20 +510,20 @@ Public Class resultfrm
                         e.Graphics.DrawString(dispgrid.Columns(dispcount).Name, TabFt, Brushes.Black, pprectf, sf)
                         pprectf.X = pprectf.X + pprectf.Width
                     Next
-                    ppntop += TabFt.Height + SEPRATOR_
+                    ppntop += TabFt.Height + SEPARATOR
                     GoTo lnext
 
                 Case Is = "G" ' 群別見出し設定（食品名）
                     If Strings.Right(ppnode, 1) = "N" Then
                         ' The number sits between the first character and the dash. For "G12-N",
                         ' InStr finds the dash at 4 and Mid(…, 2, 2) gives "12".
-                        FtNum = Mid(ppnode, 2, InStr(ppnode, "-") - 2)
-                        e.Graphics.DrawString(CStr(FtNum + 1) & ": " & indexfrm.IndexListBox.Items.Item(FtNum),
+                        groupnum = Mid(ppnode, 2, InStr(ppnode, "-") - 2)
+                        e.Graphics.DrawString(CStr(groupnum + 1) & ": " & indexfrm.IndexListBox.Items.Item(groupnum),
                                               Ft, Brushes.Black, leftmrg, ppntop)
-                        ppntop += (Ft.Height + SEPRATOR_)
+                        ppntop += (Ft.Height + SEPARATOR)
                     ElseIf Strings.Right(ppnode, 1) = "D" Then
                         ' 群別集計行の印刷
-                        FtNum = Mid(ppnode, 2, InStr(ppnode, "-") - 2)
+                        groupnum = Mid(ppnode, 2, InStr(ppnode, "-") - 2)
                         pprectf.X = leftmrg
                         pprectf.Y = ppntop
                         pprectf.X = pprectf.X + dispwidth(0)
@@ -538,10 +537,10 @@ Public Class resultfrm
                             ' Subtotals come from TotaldGrid row group + 1 at the grid column
                             ' index. This is valid only after group mode removed the checkbox
                             ' column.
-                            e.Graphics.DrawString(TotaldGrid(dispcount, FtNum + 1).Value, TabFt, Brushes.Black, pprectf, sf)
+                            e.Graphics.DrawString(TotaldGrid(dispcount, groupnum + 1).Value, TabFt, Brushes.Black, pprectf, sf)
                             pprectf.X = pprectf.X + pprectf.Width
                         Next
-                        ppntop += (TabFt.Height + SEPRATOR_)
+                        ppntop += (TabFt.Height + SEPARATOR)
                     Else
 
                         ' データグリッドビューの印刷
@@ -562,14 +561,14 @@ Public Class resultfrm
                             e.Graphics.DrawString(dispgrid(dispcount, ingcount).Value, TabFt, Brushes.Black, pprectf, sf)
                             pprectf.X = pprectf.X + pprectf.Width
                         Next
-                        ppntop += (TabFt.Height + SEPRATOR_)
+                        ppntop += (TabFt.Height + SEPARATOR)
                     End If
                     GoTo lnext
 
                 Case Is = "L"
                     ' A rule spans the printable width and consumes only the separator height.
                     e.Graphics.DrawLine(Pens.Black, leftmrg, CInt(ppntop), docwidth + leftmrg, CInt(ppntop))
-                    ppntop += SEPRATOR_
+                    ppntop += SEPARATOR
                     GoTo lnext
 
                 Case Is = "M" ' 献立見出し・データ行の印字
@@ -578,7 +577,7 @@ Public Class resultfrm
                     n_row = Mid(ppnode, 2, InStr(ppnode, "-") - 2)
                     If Strings.Right(ppnode, 1) = "N" Then
                         e.Graphics.DrawString(disptab.TabPages(n_row).Text, Ft, Brushes.Black, leftmrg, ppntop)
-                        ppntop += (Ft.Height + SEPRATOR_)
+                        ppntop += (Ft.Height + SEPARATOR)
                         GoTo lnext
                     Else 'データグリッドビューの印刷
                         dispgrid = disptab.TabPages(n_row).Controls(0)
@@ -595,7 +594,7 @@ Public Class resultfrm
                             e.Graphics.DrawString(dispgrid(dispcount, ingcount).Value, TabFt, Brushes.Black, pprectf, sf)
                             pprectf.X = pprectf.X + pprectf.Width
                         Next
-                        ppntop += (TabFt.Height + SEPRATOR_)
+                        ppntop += (TabFt.Height + SEPARATOR)
                         GoTo lnext
                     End If
 
@@ -628,7 +627,7 @@ Public Class resultfrm
                         pprectf.X = pprectf.X + pprectf.Width
                         ingcount = ingcount + 1
                     Next
-                    ppntop += (TabFt.Height + SEPRATOR_)
+                    ppntop += (TabFt.Height + SEPARATOR)
             End Select
 
 lnext:
@@ -712,9 +711,9 @@ lnext:
         Dim linecount As Long                   ' エクセル出力行数
         Dim fmt As String                       ' 書式文字列
         Dim sumtext As String                   ' エクセル総和数式設定用文字列
-        Dim tmp As String                       ' 計算用一時データ（テキスト）
+        Dim node As String                      ' 出力するノード
         Dim gname As Integer                    ' 食品群番号
-        Dim tname As Integer                    ' タブ名数操作用
+        Dim tabindex As Integer                 ' タブ番号
         Dim fpdata As FoodProperty              ' 食品群別集計用食品構造体変数
         Dim xls As New Microsoft.Office.Interop.Excel.Application
         Dim xlsAppSheet As Microsoft.Office.Interop.Excel.Worksheet
@@ -752,7 +751,6 @@ lnext:
             xls.Visible = False
             xls.Workbooks.Add()
             xls.SheetsInNewWorkbook = 1
-            Dim xlsBook As Microsoft.Office.Interop.Excel.Workbook = xls.ActiveWorkbook
             xlsAppSheet = xls.ActiveWorkbook.ActiveSheet
 
             ' A列のセルの表示書式を設定する
@@ -774,9 +772,9 @@ lnext:
             ' 書式処理
             linecount = 1
             sumtext = "= "
-            For groupindex As Integer = 1 To PProcn.Count
-                tmp = PProcn(groupindex)
-                Select Case Strings.Left(tmp, 1)
+            For nodeindex As Integer = 1 To PProcn.Count
+                node = PProcn(nodeindex)
+                Select Case Strings.Left(node, 1)
                     Case Is = "F"   ' カラム見出し
                         ' 図表タブコントロール、データグリッドビューオブジェクト入れ換え
                         GetTabGrid(mainfrm.ActiveMdiChild, disptab, dispgrid)
@@ -791,17 +789,17 @@ lnext:
                         ' Headers take two rows, names and then units, hence the extra step.
                         linecount = linecount + 1
                     Case Is = "G"  ' 食品群別
-                        If Strings.Right(tmp, 1) = "N" Then ' 食品群の名称設定
-                            gname = CInt(Mid(tmp, 2, InStr(tmp, "-") - 2))
+                        If Strings.Right(node, 1) = "N" Then ' 食品群の名称設定
+                            gname = CInt(Mid(node, 2, InStr(node, "-") - 2))
                             xlsAppSheet.Cells(linecount, 1).Value = gname + 1
                             ' Overrides the column's "00000" format so the group number shows
                             ' plainly.
                             xlsAppSheet.Cells(linecount, 1).NumberFormatLocal = "0"
                             xlsAppSheet.Cells(linecount, 2).Value = indexfrm.IndexListBox.Items.Item(gname)
                             xlsAppSheet.Range(xlsAppSheet.Cells(linecount, 1), xlsAppSheet.Cells(linecount, dispgrid.ColumnCount)).Interior.ColorIndex = 37
-                        ElseIf Strings.Right(tmp, 1) = "D" Then ' 食品群別集計行設定
+                        ElseIf Strings.Right(node, 1) = "D" Then ' 食品群別集計行設定
                             fmt = ""
-                            gname = CInt(Mid(tmp, 2, InStr(tmp, "-") - 2))
+                            gname = CInt(Mid(node, 2, InStr(node, "-") - 2))
                             xlsAppSheet.Cells(linecount, 2).HorizontalAlignment =
                                 Microsoft.Office.Interop.Excel.XlHAlign.xlHAlignCenter
                             xlsAppSheet.Cells(linecount, 2).Value = "(小計)"
@@ -825,9 +823,9 @@ lnext:
                         Else
                             ' データグリッドビューの設定
                             ' 行データ読込み
-                            tname = CInt(Mid(tmp, 2, InStr(tmp, "-") - 2))
-                            gname = CInt(Strings.Right(tmp, Len(tmp) - InStr(tmp, "-")))
-                            dispgrid = disptab.TabPages(tname).Controls(0) ' 印刷行データグリッドビューコントロール取得
+                            tabindex = CInt(Mid(node, 2, InStr(node, "-") - 2))
+                            gname = CInt(Strings.Right(node, Len(node) - InStr(node, "-")))
+                            dispgrid = disptab.TabPages(tabindex).Controls(0) ' 印刷行データグリッドビューコントロール取得
                             ' 食品成分設定
                             ' キー値読込み
                             OneFoodGet(IDtoNum(dispgrid(0, gname).Value), fpdata)
@@ -851,16 +849,16 @@ lnext:
                             Next
                         End If
                     Case Is = "M"  ' データグリッドビュー設定
-                        tname = CInt(Mid(tmp, 2, InStr(tmp, "-") - 2))
-                        If Strings.Right(tmp, 1) = "N" Then ' タブ名の設定
-                            xlsAppSheet.Cells(linecount, 1).Value = disptab.TabPages(tname).Text
+                        tabindex = CInt(Mid(node, 2, InStr(node, "-") - 2))
+                        If Strings.Right(node, 1) = "N" Then ' タブ名の設定
+                            xlsAppSheet.Cells(linecount, 1).Value = disptab.TabPages(tabindex).Text
                             xlsAppSheet.Range(xlsAppSheet.Cells(linecount, 1), xlsAppSheet.Cells(linecount, dispgrid.ColumnCount)).Interior.ColorIndex = 37
                         Else
                             fmt = ""
                             ' データグリッドビューの設定
                             ' 行データ読込み
-                            dispgrid = disptab.TabPages(tname).Controls(0)
-                            gname = CInt(Strings.Right(tmp, Len(tmp) - InStr(tmp, "-")))
+                            dispgrid = disptab.TabPages(tabindex).Controls(0)
+                            gname = CInt(Strings.Right(node, Len(node) - InStr(node, "-")))
                             If gname = 0 Then
                                 ' 集計行処理
                                 xlsAppSheet.Cells(linecount, 2).HorizontalAlignment =
@@ -966,7 +964,7 @@ EXPEXCELERR:
     Private Sub PrintMenuFileCSV_Click(sender As Object, e As EventArgs) Handles PrintMenuFileCSV.Click
         Dim disptab As New TabControl
         Dim dispgrid As New DataGridView
-        Dim disptabcount As Integer
+        Dim nodeindex As Integer
         Dim ingcount As Integer
         Dim line As String
         Dim node As String
@@ -980,7 +978,7 @@ EXPEXCELERR:
 
         ' 出力するノードの取得
         CollectionSet()
-        disptabcount = 1
+        nodeindex = 1
 
         ' SaveFileDialogクラスのインスタンスを作成
         FD.InitialDirectory =
@@ -1006,8 +1004,8 @@ EXPEXCELERR:
             ' Encoding.Default writes in the system's ANSI code page. False replaces any existing
             ' file.
             objWriter = My.Computer.FileSystem.OpenTextFileWriter(FD.FileName, False, System.Text.Encoding.Default)
-            Do While disptabcount <= PProcn.Count
-                node = PProcn(disptabcount)
+            Do While nodeindex <= PProcn.Count
+                node = PProcn(nodeindex)
                 ' 文字列の初期化
                 line = ""
                 ' Every node writes one line. "L" falls to Case Else and becomes an empty line.
@@ -1071,7 +1069,7 @@ EXPEXCELERR:
 
                 ' 書き込み
                 objWriter.WriteLine(line)
-                disptabcount += 1
+                nodeindex += 1
             Loop
 
             ' 終了処理
@@ -1093,9 +1091,9 @@ EXPCSVERR:
     ' [ファイル] - [QRコード作成]
     Private Sub PrintMenuFileQR_Click(sender As Object, e As EventArgs) Handles PrintMenuFileQR.Click
         Dim keylist As String
-        Dim tilename As String
+        Dim titlename As String
         Dim line As String
-        Dim gckey As Double
+        Dim weight As Double
         Dim qrArrayData() As String
         Dim ingcount As Integer
         Dim itemcount As Integer
@@ -1146,13 +1144,13 @@ EXPCSVERR:
         FD.OverwritePrompt = True
         If mainfrm.ActiveMdiChild.Tag = "" Then
             FD.FileName = "new_menu.jpg"
-            tilename = "new_menu"
+            titlename = "new_menu"
         Else
             FD.FileName =
                 Strings.Left(mainfrm.ActiveMdiChild.Tag, Len(mainfrm.ActiveMdiChild.Tag) - 4) & ".jpg"
             ' The title comes from the default name set before the dialog, so a name typed in the
             ' dialog does not change it.
-            tilename = System.IO.Path.GetFileNameWithoutExtension(FD.FileName)
+            titlename = System.IO.Path.GetFileNameWithoutExtension(FD.FileName)
         End If
 
         ' ダイアログを表示する
@@ -1173,10 +1171,10 @@ EXPCSVERR:
             line = txtQRList
             line = line + "V60/"
             ' The title is capped at 12 characters.
-            If Len(tilename) > 12 Then
-                line = line + Strings.Left(tilename, 12)
+            If Len(titlename) > 12 Then
+                line = line + Strings.Left(titlename, 12)
             Else
-                line = line + tilename
+                line = line + titlename
             End If
             ' 各成分読込み
             For ingcount = 0 To disptab.TabCount - 1
@@ -1186,12 +1184,12 @@ EXPCSVERR:
                     For itemcount = 1 To dispgrid.RowCount - 2
                         If dispgrid(0, itemcount).Value <> "" Then
                             ' 食品なら集計
-                            gckey = dispgrid(2, itemcount).Value
+                            weight = dispgrid(2, itemcount).Value
                             OneFoodGet(IDtoNum(dispgrid(0, itemcount).Value), fpdata)
                             For dispcount = 0 To 14
                                 ' Column 2 holds the amount. Each value adds amount × Comp / 100,
                                 ' so 150 and 2.0 add 3.0; a missing value (-1) adds nothing.
-                                If fpdata.Comp(comparray(dispcount)) <> -1 Then groupdata(dispcount) += (fpdata.Comp(comparray(dispcount)) * gckey / 100)
+                                If fpdata.Comp(comparray(dispcount)) <> -1 Then groupdata(dispcount) += (fpdata.Comp(comparray(dispcount)) * weight / 100)
                             Next
                         End If
                     Next
