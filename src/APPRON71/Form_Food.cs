@@ -1,6 +1,7 @@
 using System;
 using System.Windows.Forms;
-using IniFileParser.Model;
+using IniParser;
+using IniParser.Model;
 using System.Drawing;
 
 namespace APPRON71
@@ -60,7 +61,7 @@ namespace APPRON71
         {
             // Every FoodFrm key read here must exist as an integer, or int.Parse throws and the
             // form fails to load.
-            IniData ini = new IniFileParser.IniFileParser().ReadFile(Parameters.iniFileDir);
+            IniData ini = new FileIniDataParser().ReadFile(Parameters.iniFileDir);
 
             this.Location = new Point(int.Parse(ini["FoodFrm"]["X"]), int.Parse(ini["FoodFrm"]["Y"]));
             this.Width = int.Parse(ini["FoodFrm"]["Width"]);
@@ -128,7 +129,7 @@ namespace APPRON71
 
         private void Form_Food_FormClosing(object sender, FormClosingEventArgs e)
         {
-            IniFileParser.IniFileParser parser = new IniFileParser.IniFileParser();
+            FileIniDataParser parser = new FileIniDataParser();
 
             // The file is read again so that other sections survive when it is written back.
             IniData ini = parser.ReadFile(Parameters.iniFileDir);

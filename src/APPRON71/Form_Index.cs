@@ -1,6 +1,7 @@
 using System;
 using System.Windows.Forms;
-using IniFileParser.Model;
+using IniParser;
+using IniParser.Model;
 using System.Drawing;
 
 namespace APPRON71
@@ -17,7 +18,7 @@ namespace APPRON71
 
         private void Form_Index_Load(object sender, EventArgs e)
         {
-            IniData ini = new IniFileParser.IniFileParser().ReadFile(Parameters.iniFileDir);
+            IniData ini = new FileIniDataParser().ReadFile(Parameters.iniFileDir);
 
             // X, Y and TopMost must exist in IndexFrm as integers. The size is not stored because
             // this dialog has a fixed border.
@@ -82,7 +83,7 @@ namespace APPRON71
                 Parameters.frm_food.Close();
             }
 
-            IniFileParser.IniFileParser parser = new IniFileParser.IniFileParser();
+            FileIniDataParser parser = new FileIniDataParser();
 
             // Reading after that write keeps the FoodFrm values the food window just saved.
             IniData ini = parser.ReadFile(Parameters.iniFileDir);

@@ -28,14 +28,14 @@ namespace APPRON71
                 string caption, MessageBoxButtons button, MessageBoxIcon icon)
         {
             // インスタンスハンドルの取得
-            IntPtr m_hInstance = WinAPI.GetWindowLong(m_ownerWindow.Handle, WinAPI.GWL_HINSTANCE);
+            IntPtr hInstance = WinAPI.GetWindowLong(m_ownerWindow.Handle, WinAPI.GWL_HINSTANCE);
 
             // スレッドIDの取得
-            IntPtr m_ThreadID = WinAPI.GetCurrentThreadId();
+            IntPtr threadId = WinAPI.GetCurrentThreadId();
 
             // スレッドローカルフックプロシージャのインストール（WH_CBT）
             m_hookProc = HookProc;
-            m_hHook = WinAPI.SetWindowsHookEx(5, m_hookProc, m_hInstance, m_ThreadID);
+            m_hHook = WinAPI.SetWindowsHookEx(5, m_hookProc, hInstance, threadId);
 
             // The thread-local CBT hook installed above acts when this box activates.
             DialogResult result = MessageBox.Show(m_ownerWindow, messageBoxText,
@@ -50,12 +50,12 @@ namespace APPRON71
             // a box 300 wide give nX 250. The hook is then removed, so only this box is moved.
             if (nCode == WinAPI.HCBT_ACTIVATE)
             {
-                WinAPI.GetWindowRect(m_ownerWindow.Handle, out WinAPI.RECT r);
-                WinAPI.GetWindowRect(wParam, out WinAPI.RECT r2);
+                WinAPI.GetWindowRect(m_ownerWindow.Handle, out WinAPI.RECT ownerRect);
+                WinAPI.GetWindowRect(wParam, out WinAPI.RECT boxRect);
 
                 // メッセージボックスの位置・サイズを計算
-                int nX = r.Left + ((r.Right - r.Left) / 2) - ((r2.Right - r2.Left) / 2);
-                int nY = r.Top + ((r.Bottom - r.Top) / 2) - ((r2.Bottom - r2.Top) / 2);
+                int nX = ownerRect.Left + ((ownerRect.Right - ownerRect.Left) / 2) - ((boxRect.Right - boxRect.Left) / 2);
+                int nY = ownerRect.Top + ((ownerRect.Bottom - ownerRect.Top) / 2) - ((boxRect.Bottom - boxRect.Top) / 2);
 
                 // メッセージボックスを移動（SWP_NOACTIVATE付き）
                 WinAPI.SetWindowPos(wParam, 0, nX, nY, 0, 0, WinAPI.SWP_NOZORDER | WinAPI.SWP_NOSIZE | 0x0010);

@@ -138,8 +138,7 @@ namespace APPRON71
                 dgrid.CurrentCell.Value is null ||
                 !rectC.Contains(p))
             {
-                Point cPos = Cursor.Position;
-                Parameters.context.Show(cPos);
+                Parameters.context.Show(Cursor.Position);
             }
             else
             {
@@ -199,13 +198,13 @@ namespace APPRON71
                         return;
                     }
 
-                    string[] num = nics.Split('/');
-                    if (num.Length == 1)
+                    string[] nums = nics.Split('/');
+                    if (nums.Length == 1)
                     {
                         // With a single match the 1-based number becomes the record index, e.g.
                         // "12" gives 11. CellParsing reads nicnum right after validation, so it
                         // must be set here.
-                        Parameters.nicnum = int.Parse(num[0]) - 1;
+                        Parameters.nicnum = int.Parse(nums[0]) - 1;
                     }
                     else // 同名食品が複数
                     {
@@ -310,7 +309,7 @@ namespace APPRON71
 
             int pos = num * rs;
             byte[] buffer = new byte[rs];
-            nint retIntPtr;
+            nint block;
 
             using (FileStream fsRead = File.Open(Parameters.FileDir + "nutrients.dat", FileMode.Open, FileAccess.Read))
             {
@@ -319,10 +318,10 @@ namespace APPRON71
             }
             // PtrToStructure reads from unmanaged memory, so the bytes are copied there first. The
             // result holds its own strings and array, so the block can be freed right after.
-            retIntPtr = Marshal.AllocHGlobal(rs);
-            Marshal.Copy(buffer, 0, retIntPtr, rs);
-            FoodProperty entry = (FoodProperty)Marshal.PtrToStructure(retIntPtr, typeof(FoodProperty));
-            Marshal.FreeHGlobal(retIntPtr);
+            block = Marshal.AllocHGlobal(rs);
+            Marshal.Copy(buffer, 0, block, rs);
+            FoodProperty entry = (FoodProperty)Marshal.PtrToStructure(block, typeof(FoodProperty));
+            Marshal.FreeHGlobal(block);
 
             return entry;
         }
@@ -393,7 +392,7 @@ namespace APPRON71
             for (int j = 2; j < dgrid.ColumnCount; j++)
             {
                 double value = 0;
-                bool flag = true;
+                bool allnull = true;
                 // Covers rows 1 to RowCount-2, because row 0 holds the totals and the last row is
                 // the empty entry row. Values are parsed from their formatted strings, thousands
                 // separators included.
@@ -401,12 +400,12 @@ namespace APPRON71
                 {
                     if (!(dgrid[j, i].Value is null))
                     {
-                        flag = false;
+                        allnull = false;
                         value += double.Parse((string)dgrid[j, i].Value);
                     }
                 }
                 // A column with no values keeps an empty total rather than 0.
-                dgrid[j, 0].Value = (flag) ? null :
+                dgrid[j, 0].Value = (allnull) ? null :
         value.ToString(Parameters.val_fmt[Parameters.CComp[j].Float]);
             }
             Parameters.hnd_flag = true;
@@ -499,8 +498,8 @@ namespace APPRON71
             {
                 using StreamWriter sw = new StreamWriter(filename, false, Encoding.GetEncoding("Shift_JIS"));
                 //先頭行（最初の1行）
-                string sprdstr = "APPRON71," +Parameters.disp_flag + "," + Parameters.tabC.TabCount;
-                sw.WriteLine(sprdstr);
+                string line = "APPRON71," +Parameters.disp_flag + "," + Parameters.tabC.TabCount;
+                sw.WriteLine(line);
 
                 for (int k = 0; k < Parameters.tabC.TabCount; k++)
                 {
@@ -511,15 +510,15 @@ namespace APPRON71
                     // One line per card holds the name, the row count, then an ID and an amount
                     // per row, e.g. "Lunch,2,<id>,150.0,<id>,20.0". The count excludes the totals
                     // row and the empty bottom row, and an empty row writes two empty fields.
-                    sprdstr = Parameters.tabC.TabPages[k].Text + "," + (dgrid.RowCount - 2) + ",";
+                    line = Parameters.tabC.TabPages[k].Text + "," + (dgrid.RowCount - 2) + ",";
                     for (int row = 1; row < dgrid.RowCount - 1; row++)
                     {
-                        sprdstr += dgrid[0, row].Value is null ? "," : (string)dgrid[0, row].Value + ",";
+                        line += dgrid[0, row].Value is null ? "," : (string)dgrid[0, row].Value + ",";
                         // Thousands separators are removed, so "1,234.6" stays one field.
-                        sprdstr += dgrid[2, row].Value is null ? "" : ((string)dgrid[2, row].Value).Replace(",", "");
-                        sprdstr += (row != dgrid.RowCount - 2) ? "," : "";
+                        line += dgrid[2, row].Value is null ? "" : ((string)dgrid[2, row].Value).Replace(",", "");
+                        line += (row != dgrid.RowCount - 2) ? "," : "";
                     }
-                    sw.WriteLine(sprdstr);
+                    sw.WriteLine(line);
                 }
                 Parameters.edit_flag = false;
                 return true;
@@ -539,21 +538,21 @@ namespace APPRON71
             {
                 using StreamReader sr = new StreamReader(filename, Encoding.GetEncoding("Shift_JIS"));
                 Programs pgm = new Programs();
-                string[] rows;
-                FoodProperty OneFood = new FoodProperty { };
+                string[] fields;
+                FoodProperty OneFood = new FoodProperty();
 
                 // 先頭は必ずプログラム名
-                rows = sr.ReadLine().Split(',');
+                fields = sr.ReadLine().Split(',');
                 // A different header only warns, and loading continues with the current disp_flag.
-                if (rows[0].Trim() != "APPRON71")
+                if (fields[0].Trim() != "APPRON71")
                 {
                     _ = MsgBox.Show(Parameters.frm_Main, "読み込まれたデータは他のバージョンで作成されたものです。\nご注意ください。", "献立の読み込み", MessageBoxButtons.OK, MessageBoxIcon.Warning);
                 }
                 else
                 {
-                    Parameters.disp_flag = rows[1].Trim();
+                    Parameters.disp_flag = fields[1].Trim();
                 }
-                int tabN = int.Parse(rows[2]);
+                int tabN = int.Parse(fields[2]);
                 for (int i = 0; i < tabN; i++)
                 {
                     pgm.MenuCard_Add("献立" + (i + 1));
@@ -563,33 +562,33 @@ namespace APPRON71
                 // loading.
                 for (int k = 0; k < tabN; k++)
                 {
-                    rows = sr.ReadLine().Split(',');
+                    fields = sr.ReadLine().Split(',');
                     // SetOneFood writes into the selected tab's grid, so each tab is selected
                     // before its rows are added.
                     Parameters.tabC.SelectedTab = Parameters.tabC.TabPages[k];
-                    Parameters.tabC.SelectedTab.Text = rows[0].Trim();
+                    Parameters.tabC.SelectedTab.Text = fields[0].Trim();
                     DataGridView dgrid = (DataGridView)Parameters.tabC.SelectedTab.Controls[0];
                     // Auto-sizing is off while rows are added and is restored afterwards, so
                     // columns are sized once.
                     dgrid.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None;
-                    if (rows[1].Trim() != "0")
+                    if (fields[1].Trim() != "0")
                     {
-                        int row = int.Parse(rows[1]);
-                        for (int i = 0; i < row; i++)
+                        int rowCount = int.Parse(fields[1]);
+                        for (int i = 0; i < rowCount; i++)
                         {
                             // Row i has its ID at field 2i+2 and its amount at 2i+3, e.g. row 1
                             // uses fields 4 and 5. An empty ID keeps a blank row.
-                            if (rows[2 * i + 2].Trim() != "")
+                            if (fields[2 * i + 2].Trim() != "")
                             {
-                                int num = IDToNum(rows[2 * i + 2].Trim());
-                                if (num == -1)
+                                int foodNum = IDToNum(fields[2 * i + 2].Trim());
+                                if (foodNum == -1)
                                 {
-                                    _ = MsgBox.Show(Parameters.frm_Main, "食品番号: " + rows[2 * i + 2].Trim() + " は存在しません。", "献立の読み込み", MessageBoxButtons.OK, MessageBoxIcon.Warning);
+                                    _ = MsgBox.Show(Parameters.frm_Main, "食品番号: " + fields[2 * i + 2].Trim() + " は存在しません。", "献立の読み込み", MessageBoxButtons.OK, MessageBoxIcon.Warning);
                                 }
                                 else
                                 {
-                                    OneFood = GetOneFood(num);
-                                    SetOneFood(OneFood, double.Parse(rows[2 * i + 3]));
+                                    OneFood = GetOneFood(foodNum);
+                                    SetOneFood(OneFood, double.Parse(fields[2 * i + 3]));
                                 }
                             }
                             else
