@@ -185,6 +185,7 @@ Errhandle:
         Dim sheetcount As Integer
         Dim code As String
         Dim weight As String
+        Dim prev_dflag As String = tmp_dflag
 
         On Error GoTo Errhandle
         ' The active window counts as unused when every sheet's total weight cell (2, 0) is blank.
@@ -305,6 +306,8 @@ Errhandle:
         frm.Show()
         Return True
 Errhandle:
+        ' New windows take their columns from tmp_dflag, so a file that can't be read leaves it as it was.
+        tmp_dflag = prev_dflag
         MsgBox("献立ファイルを読み込めませんでした。", MsgBoxStyle.Exclamation, "APPRON Ver.6.0")
         Return False
     End Function

@@ -69,5 +69,15 @@ Public Class FileTests
         IO.File.WriteAllText(bad, "APPRON" & vbCrLf)
         said = UIDialog(Sub() MainForm().OpenToolStripMenuItem.PerformClick(), AnswerFile(bad), Answer(DialogResult.OK), Answer(DialogResult.OK))
         Assert.EndsWith("APPRON Ver.6.0|献立ファイルを読み込めませんでした。" & vbLf, said)
+
+        ' A V6.0 file that can't be read leaves the columns that new windows take as they were.
+        Dim columns = Function(w As appron.menufrm) String.Join(",", CType(w.MenuTab.TabPages(0).Controls(0), DataGridView).Columns.Cast(Of DataGridViewColumn).Select(Function(col) col.Name))
+        Dim before = UI(Function() columns(MainForm().ActiveMdiChild))
+        IO.File.WriteAllText(bad, "APPRONV60, 111, x" & vbCrLf)
+        said = UIDialog(Sub() MainForm().OpenToolStripMenuItem.PerformClick(), AnswerFile(bad), Answer(DialogResult.OK))
+        Assert.EndsWith("APPRON Ver.6.0|献立ファイルを読み込めませんでした。" & vbLf, said)
+        Dim window = NewWindow()
+        Assert.Equal(5, UI(Function() window.MenuTab.TabCount))
+        Assert.Equal(before, UI(Function() columns(window)))
     End Sub
 End Class
