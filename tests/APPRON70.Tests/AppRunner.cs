@@ -43,7 +43,7 @@ internal static class AppRunner
         // a change looks again.
         Form box = WaitFor(() => { try { return Find(f => true); } catch (InvalidOperationException) { return null; } });
         StartMessage = (string)box.Invoke((Func<string>)(() => Text(box)));
-        box.BeginInvoke((Action)(() => box.DialogResult = DialogResult.OK));
+        box.BeginInvoke((Action)(() => Answer(DialogResult.OK)(box)));
         main = Parameters.frm_Main;
         WaitFor(() => UI(() => Parameters.ssC.Items[1].Text != "0"));   // Form_Main_Load has ended
         // The window is drawn, as the user sees it, before the steps begin.
@@ -79,7 +79,8 @@ internal static class AppRunner
         return said;
     }
 
-    internal static Action<Form> Answer(DialogResult r) => f => f.DialogResult = r;
+    // Presses the dialog's own button for r (Mono's message box labels them OK, Cancel, Yes, No).
+    internal static Action<Form> Answer(DialogResult r) => f => f.Controls.OfType<Button>().First(b => b.Text == r.ToString()).PerformClick();
 
     // Mono's file dialog: the path into its file name box, then Open or Save.
     internal static Action<Form> AnswerFile(string path) => f =>

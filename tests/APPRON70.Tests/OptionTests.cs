@@ -51,7 +51,7 @@ public class OptionTests
     {
         Fresh();
         Form owner = null;
-        string said = UIDialog(() => { Type(Grid(), 0, 1, "01001"); Click("ToolStripMenuItem_DeleteFood"); }, f => { owner = f.Owner; f.DialogResult = DialogResult.Cancel; });
+        string said = UIDialog(() => { Type(Grid(), 0, 1, "01001"); Click("ToolStripMenuItem_DeleteFood"); }, f => { owner = f.Owner; Answer(DialogResult.Cancel)(f); });
         // MsgBox's hook calls reach the stand-in through appron.exe.config's dllmap.
         Assert.Equal("食材の削除|【こめ　生】 を削除します。\nTrueTrue", said + (owner == Main()) + File.ReadAllText("/proc/self/maps").Contains("libwinapi.so"));
     }

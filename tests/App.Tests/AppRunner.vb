@@ -129,8 +129,9 @@ Friend Module AppRunner
         Return String.Join("|", Enumerable.Range(0, 4).Select(Function(c) CStr(g(c, r).Value)))
     End Function
 
+    ' Presses the dialog's own button for result (Mono's message box labels them OK, Cancel, Yes, No).
     Friend Function Answer(result As DialogResult) As Action(Of Form)
-        Return Sub(f) f.DialogResult = result
+        Return Sub(f) f.Controls.OfType(Of Button)().First(Function(b) b.Text = result.ToString()).PerformClick()
     End Function
 
     ' The caption and, for a message box, its message (Mono's message box keeps it in a field).
